@@ -4,9 +4,9 @@ Partial Public Class QueryBuilder
 
     ''' <summary>
     ''' Spliced in as the first argument of every Printf call in the totals views, so it sets the
-    ''' text format of every summed column in all of them at once.
+    ''' text format of every summed column in all of them at once: two decimals, as a SQL literal.
     ''' </summary>
-    Private Shared ReadOnly DecimalString As String
+    Private Shared ReadOnly DecimalString As String = "'%.2f'"
 
     ''' <summary>
     ''' Returns a script that replaces the 1099-B totals view with one row per filer that sums only

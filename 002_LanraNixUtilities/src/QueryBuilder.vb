@@ -177,6 +177,14 @@ Partial Public Class QueryBuilder
 			COMMIT;"
         Return _strQuery
     End Function
+    ''' <summary>
+    ''' Reads the preparer row(s); EfileMsg reads IsUsed of the first.
+    ''' </summary>
+    Public Shared Function GetPreparer() As String
+        Dim _strQuery As String = ""
+        _strQuery = "Select * from Preparer;"
+        Return _strQuery
+    End Function
     Public Shared Function CheckDeadlineTable() As String
         Dim _strQuery As String = ""
         _strQuery = "Select * from FilingDeadlines;"
