@@ -1,0 +1,33 @@
+Imports LanraNix.TaxSoftware.ViewModel
+
+''' <summary>
+''' The main window: every screen opens from its menu, documents as its MDI children.
+''' </summary>
+Public Class MdiHost
+    Inherits Form
+
+    Friend WithEvents MainMenu As New MenuStrip
+    Friend WithEvents mnuEfile As New ToolStripMenuItem("&E-File")
+    Friend WithEvents mnuQuickHelp As New ToolStripMenuItem("&Quick Help")
+
+    Public Sub New()
+        IsMdiContainer = True
+        Text = BaseVm.SoftwareTitle
+        Size = New Size(1000, 720)
+        StartPosition = FormStartPosition.CenterScreen
+        MainMenu.Items.AddRange({mnuEfile, mnuQuickHelp})
+        MainMenuStrip = MainMenu
+        Controls.Add(MainMenu)
+    End Sub
+
+    Private Sub mnuEfile_Click(sender As Object, e As EventArgs) Handles mnuEfile.Click
+        Using dialog As New EfileMsg
+            dialog.ShowDialog(Me)
+        End Using
+    End Sub
+
+    Private Sub mnuQuickHelp_Click(sender As Object, e As EventArgs) Handles mnuQuickHelp.Click
+        Dim help As New QuickHelpUserControl With {.StartPosition = FormStartPosition.CenterParent}
+        help.Show(Me)
+    End Sub
+End Class
