@@ -9,13 +9,14 @@ Public Class MdiHost
     Friend WithEvents MainMenu As New MenuStrip
     Friend WithEvents mnuEfile As New ToolStripMenuItem("&E-File")
     Friend WithEvents mnuQuickHelp As New ToolStripMenuItem("&Quick Help")
+    Friend WithEvents mnuUpdate As New ToolStripMenuItem("Check for &Update")
 
     Public Sub New()
         IsMdiContainer = True
         Text = BaseVm.SoftwareTitle
         Size = New Size(1000, 720)
         StartPosition = FormStartPosition.CenterScreen
-        MainMenu.Items.AddRange({mnuEfile, mnuQuickHelp})
+        MainMenu.Items.AddRange({mnuEfile, mnuQuickHelp, mnuUpdate})
         MainMenuStrip = MainMenu
         Controls.Add(MainMenu)
     End Sub
@@ -29,5 +30,11 @@ Public Class MdiHost
     Private Sub mnuQuickHelp_Click(sender As Object, e As EventArgs) Handles mnuQuickHelp.Click
         Dim help As New QuickHelpUserControl With {.StartPosition = FormStartPosition.CenterParent}
         help.Show(Me)
+    End Sub
+
+    ''' <summary>The download window shows itself only when a newer version is being downloaded.</summary>
+    Private Sub mnuUpdate_Click(sender As Object, e As EventArgs) Handles mnuUpdate.Click
+        Dim download As New UpdateDownload(Configuration.ConfigurationManager.AppSettings("ProgramVersion"),
+                                           CInt(Configuration.ConfigurationManager.AppSettings("ProductId")))
     End Sub
 End Class
