@@ -10,13 +10,14 @@ Public Class MdiHost
     Friend WithEvents mnuEfile As New ToolStripMenuItem("&E-File")
     Friend WithEvents mnuQuickHelp As New ToolStripMenuItem("&Quick Help")
     Friend WithEvents mnuUpdate As New ToolStripMenuItem("Check for &Update")
+    Friend WithEvents mnuPayersList As New ToolStripMenuItem("&Payers List")
 
     Public Sub New()
         IsMdiContainer = True
         Text = BaseVm.SoftwareTitle
         Size = New Size(1000, 720)
         StartPosition = FormStartPosition.CenterScreen
-        MainMenu.Items.AddRange({mnuEfile, mnuQuickHelp, mnuUpdate})
+        MainMenu.Items.AddRange({mnuEfile, mnuQuickHelp, mnuUpdate, mnuPayersList})
         MainMenuStrip = MainMenu
         Controls.Add(MainMenu)
     End Sub
@@ -34,7 +35,13 @@ Public Class MdiHost
 
     ''' <summary>The download window shows itself only when a newer version is being downloaded.</summary>
     Private Sub mnuUpdate_Click(sender As Object, e As EventArgs) Handles mnuUpdate.Click
+        ' The window keeps itself: it shows once a newer version downloads and closes when done.
         Dim download As New UpdateDownload(Configuration.ConfigurationManager.AppSettings("ProgramVersion"),
                                            CInt(Configuration.ConfigurationManager.AppSettings("ProductId")))
+    End Sub
+
+    Private Sub mnuPayersList_Click(sender As Object, e As EventArgs) Handles mnuPayersList.Click
+        Dim report As New MasterPayers
+        report.ShowPreview()
     End Sub
 End Class
