@@ -104,17 +104,17 @@ Partial Public Class IrsFormw3Uc
         ' The first checked payer in this order wins. With none checked, KindOfPayer is cleared
         ' only when third-party sick pay is set, and otherwise keeps its earlier value.
         If Is941CheckBox.CheckState Then
-            Vm.KindOfPayer = EnumUtil.GetEnumDescription(KindOfPayerEnum._941)
+            Vm.KindOfPayer = EnumUtil.GetEnumDescription(KindOfPayerEnum.F941)
         ElseIf cbIsMilitary.CheckState Then
             Vm.KindOfPayer = EnumUtil.GetEnumDescription(KindOfPayerEnum.Military)
         ElseIf Is943CheckBox.CheckState Then
-            Vm.KindOfPayer = EnumUtil.GetEnumDescription(KindOfPayerEnum._943)
+            Vm.KindOfPayer = EnumUtil.GetEnumDescription(KindOfPayerEnum.F943)
         ElseIf Is944CheckBox.CheckState Then
-            Vm.KindOfPayer = EnumUtil.GetEnumDescription(KindOfPayerEnum._944)
+            Vm.KindOfPayer = EnumUtil.GetEnumDescription(KindOfPayerEnum.F944)
         ElseIf IsCt1CheckBox.CheckState Then
             Vm.KindOfPayer = EnumUtil.GetEnumDescription(KindOfPayerEnum.CT_1)
         ElseIf IsHouseholdCheckBox.CheckState Then
-            Vm.KindOfPayer = EnumUtil.GetEnumDescription(KindOfPayerEnum.Hshld)
+            Vm.KindOfPayer = EnumUtil.GetEnumDescription(KindOfPayerEnum.Household)
         ElseIf cbIsMedicare.CheckState Then
             Vm.KindOfPayer = EnumUtil.GetEnumDescription(KindOfPayerEnum.Medicare)
         ElseIf Vm.IsThirdPartySickPay = True Then
@@ -126,13 +126,13 @@ Partial Public Class IrsFormw3Uc
         If cbIsNoneApply.CheckState Then
             Vm.KindOfEmployer = EnumUtil.GetEnumDescription(KindOfEmployerEnum.None)
         ElseIf cbIs501c.CheckState Then
-            Vm.KindOfEmployer = EnumUtil.GetEnumDescription(KindOfEmployerEnum._501c)
+            Vm.KindOfEmployer = EnumUtil.GetEnumDescription(KindOfEmployerEnum.f501Ncompany)
         ElseIf cbIsStateLocalNon501c.CheckState Then
-            Vm.KindOfEmployer = EnumUtil.GetEnumDescription(KindOfEmployerEnum.State)
+            Vm.KindOfEmployer = EnumUtil.GetEnumDescription(KindOfEmployerEnum.StateOrLocalNon501)
         ElseIf cbIsStateLocal501c.CheckState Then
-            Vm.KindOfEmployer = EnumUtil.GetEnumDescription(KindOfEmployerEnum.State501c)
+            Vm.KindOfEmployer = EnumUtil.GetEnumDescription(KindOfEmployerEnum.f501Ccompany)
         ElseIf cbIsFederal.CheckState Then
-            Vm.KindOfEmployer = EnumUtil.GetEnumDescription(KindOfEmployerEnum.Fed)
+            Vm.KindOfEmployer = EnumUtil.GetEnumDescription(KindOfEmployerEnum.Federal)
         End If
 
         ' Identifier and contact fields are trimmed. The amount fields below are copied as typed.

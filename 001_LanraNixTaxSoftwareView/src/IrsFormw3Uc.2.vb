@@ -81,11 +81,11 @@ Partial Public Class IrsFormw3Uc
                 Is943CheckBox.CheckState = CheckState.Checked
             ElseIf Vm.CurrRecipientVm.ParentFilerVm.KindOfPayer = EnumUtil.GetEnumDescription(KindOfPayerEnum.F944) Then
                 Is944CheckBox.CheckState = CheckState.Checked
-            ElseIf Vm.CurrRecipientVm.ParentFilerVm.KindOfPayer = EnumUtil.GetEnumDescription(KindOfPayerEnum.CT1) Then
+            ElseIf Vm.CurrRecipientVm.ParentFilerVm.KindOfPayer = EnumUtil.GetEnumDescription(KindOfPayerEnum.CT_1) Then
                 IsCt1CheckBox.CheckState = CheckState.Checked
             ElseIf Vm.CurrRecipientVm.ParentFilerVm.KindOfPayer = EnumUtil.GetEnumDescription(KindOfPayerEnum.Household) Then
                 IsHouseholdCheckBox.CheckState = CheckState.Checked
-            ElseIf Vm.CurrRecipientVm.ParentFilerVm.KindOfPayer = EnumUtil.GetEnumDescription(KindOfPayerEnum.F943A) Then
+            ElseIf Vm.CurrRecipientVm.ParentFilerVm.KindOfPayer = EnumUtil.GetEnumDescription(KindOfPayerEnum.Medicare) Then
                 cbIsMedicare.CheckState = CheckState.Checked
             End If
 

@@ -42,6 +42,8 @@ Partial Public Class IrsFormw3Uc
     Public WithEvents Label14 As Label
 
     Private _currentRecipientVm As RecipientVm
+    Private _selectedKindOfPayer As String
+    Private _changeCode As Integer
     Public BChange As Boolean = False
 
 

@@ -11,13 +11,14 @@ Public Class MdiHost
     Friend WithEvents mnuQuickHelp As New ToolStripMenuItem("&Quick Help")
     Friend WithEvents mnuUpdate As New ToolStripMenuItem("Check for &Update")
     Friend WithEvents mnuPayersList As New ToolStripMenuItem("&Payers List")
+    Friend WithEvents mnuW3 As New ToolStripMenuItem("&W-3 Transmittal")
 
     Public Sub New()
         IsMdiContainer = True
         Text = BaseVm.SoftwareTitle
-        Size = New Size(1000, 720)
+        Size = New Size(1000, 900)
         StartPosition = FormStartPosition.CenterScreen
-        MainMenu.Items.AddRange({mnuEfile, mnuQuickHelp, mnuUpdate, mnuPayersList})
+        MainMenu.Items.AddRange({mnuEfile, mnuW3, mnuPayersList, mnuUpdate, mnuQuickHelp})
         MainMenuStrip = MainMenu
         Controls.Add(MainMenu)
     End Sub
@@ -38,6 +39,11 @@ Public Class MdiHost
         ' The window keeps itself: it shows once a newer version downloads and closes when done.
         Dim download As New UpdateDownload(Configuration.ConfigurationManager.AppSettings("ProgramVersion"),
                                            CInt(Configuration.ConfigurationManager.AppSettings("ProductId")))
+    End Sub
+
+    Private Sub mnuW3_Click(sender As Object, e As EventArgs) Handles mnuW3.Click
+        Dim dialog As New DataList With {.MdiParent = Me}
+        dialog.Show()
     End Sub
 
     Private Sub mnuPayersList_Click(sender As Object, e As EventArgs) Handles mnuPayersList.Click
