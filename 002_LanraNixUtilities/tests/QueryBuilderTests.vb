@@ -206,8 +206,8 @@ Public Class QueryBuilderTests
             db.Run(CStr(m.Invoke(Nothing, Nothing)))
         Next
         db.Run(QueryBuilder.ModifyTable1099Int())
-        For Each view In db.Run("SELECT name FROM sqlite_master WHERE type = 'view'").Rows.Cast(Of DataRow)
-            db.Run("SELECT * FROM " & view(0).ToString())
+        For Each made In db.Run("SELECT name FROM sqlite_master WHERE type = 'view'").Rows.Cast(Of DataRow)
+            db.Run("SELECT * FROM " & made(0).ToString())
         Next
     End Sub
 End Class
