@@ -78,6 +78,7 @@ namespace RalriTo.Forms2025
         private static FieldData Box(string box, string value) => new FieldData("Line" + box + "#", value ?? "");
         private static string Check(bool value) => value ? "X" : "";
         private static string Date(DateTime? value) => value?.ToString("MM/dd/yyyy") ?? "";
-        private static T At<T>(T[] values, int index) => values != null && index < values.Length ? values[index] : default;
+        /// <summary>The value at index, or the default where the array is missing or shorter.</summary>
+        internal static T At<T>(T[] values, int index) => values != null && index < values.Length ? values[index] : default;
     }
 }

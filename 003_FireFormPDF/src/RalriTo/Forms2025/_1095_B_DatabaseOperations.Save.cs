@@ -63,17 +63,15 @@ namespace RalriTo.Forms2025
                 var values = Boxes.Select(box => box.Value(item)).ToList();
                 for (int row = 0; row < _1095_B.COVERED_ROWS; row++)
                 {
-                    values.Add(At(item.CoveredName, row));
-                    values.Add(At(item.CoveredTin, row));
-                    values.Add(At(item.CoveredDateOfBirth, row));
-                    values.Add(At(item.CoveredAll12Months, row));
-                    for (int month = 0; month < 12; month++) values.Add(At(At(item.CoveredMonths, row), month));
+                    values.Add(_1095_B.At(item.CoveredName, row));
+                    values.Add(_1095_B.At(item.CoveredTin, row));
+                    values.Add(_1095_B.At(item.CoveredDateOfBirth, row));
+                    values.Add(_1095_B.At(item.CoveredAll12Months, row));
+                    for (int month = 0; month < 12; month++) values.Add(_1095_B.At(_1095_B.At(item.CoveredMonths, row), month));
                 }
                 table.Rows.Add(values.Select(v => v ?? DBNull.Value).ToArray());
             }
             return table;
         }
-
-        private static T At<T>(T[] values, int index) => values != null && index < values.Length ? values[index] : default;
     }
 }
