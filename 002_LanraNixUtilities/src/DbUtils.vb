@@ -19,8 +19,25 @@ Public Class DbUtils
                         cmd.Parameters.AddWithValue(p.Key, If(p.Value, DBNull.Value))
                     Next
                 End If
-                Using adapter As New SqliteDataAdapter(cmd)
-                    adapter.Fill(ds)
+                ' Read row by row into Object columns, named as a data adapter names them: the provider types
+                ' a column it can't map (DECIMAL (13, 2), SUM(...)) by its first row's value.
+                Using reader = cmd.ExecuteReader()
+                    Do
+                        If reader.FieldCount = 0 Then Continue Do
+                        Dim table = ds.Tables.Add("Table" & If(ds.Tables.Count = 0, "", CStr(ds.Tables.Count)))
+                        For i = 0 To reader.FieldCount - 1
+                            Dim name = reader.GetName(i), n = 0
+                            While table.Columns.Contains(name & If(n = 0, "", CStr(n)))
+                                n += 1
+                            End While
+                            table.Columns.Add(name & If(n = 0, "", CStr(n)), GetType(Object))
+                        Next
+                        Dim values(reader.FieldCount - 1) As Object
+                        While reader.Read()
+                            reader.GetValues(values)
+                            table.Rows.Add(values)
+                        End While
+                    Loop While reader.NextResult()
                 End Using
             End Using
         End Using

@@ -66,6 +66,18 @@ Public Class QueryBuilderTests
         Assert.Equal(2L, totals.Rows(0)("CountOfCOMPFEDID"))
     End Sub
 
+    <Fact>
+    Public Sub PerRecipientViewGivesEachAmountAsStored()
+        Dim filer = db.Filer("Acme")
+        Nec(db.Recipient(filer, "Ann", "Lee"), 30000D, 1, 0)
+        Nec(db.Recipient(filer, "Bo", "Kim"), 12000.75D, 1, 0)
+
+        db.Run(QueryBuilder.CreateView1099Nec())
+
+        Dim view = db.Run("SELECT Non_Emp, Non_Emp + FEDTX_WH AS Paid FROM viewForm1099NecPerRecipientPerFiler ORDER BY PERSID")
+        Assert.Equal({30000L, 30010L, 12000.75, 12010.75}, view.Rows.Cast(Of DataRow).SelectMany(Function(r) r.ItemArray))
+    End Sub
+
     <Theory>
     <InlineData("0", 1L, 100.0)>
     <InlineData("1", 1L, 50.0)>
