@@ -25,12 +25,23 @@ Public Class MdiHost
 
     Private Sub mnuEfile_Click(sender As Object, e As EventArgs) Handles mnuEfile.Click
         Using dialog As New EfileMsg
+            ' The forms list of this software title; btnEfile_Click decides ACA the same way.
+            dialog.pnlACA.Visible = Text.Contains("ACA")
+            dialog.pnlEfileLSL.Visible = Text = "LSL"
+            dialog.pnlEfileTR.Visible = Text = "TR"
             dialog.ShowDialog(Me)
         End Using
     End Sub
 
+    Private help As QuickHelpUserControl
+
+    ''' <summary>Shows the borderless help window, or closes it when it is open.</summary>
     Private Sub mnuQuickHelp_Click(sender As Object, e As EventArgs) Handles mnuQuickHelp.Click
-        Dim help As New QuickHelpUserControl With {.StartPosition = FormStartPosition.CenterParent}
+        If help IsNot Nothing AndAlso Not help.IsDisposed Then
+            help.Close()
+            Return
+        End If
+        help = New QuickHelpUserControl With {.StartPosition = FormStartPosition.CenterParent}
         help.Show(Me)
     End Sub
 

@@ -5,19 +5,28 @@ Public Class ProgramStartTests
 
     <Fact>
     Public Sub MainWindowHasTheTitleAndItsMenuOpensEachScreen()
+        FreshDatabase("LSL")
         Dim host = LanraNix.TaxSoftware.View.My.MyProject.Forms.MdiHost
         host.Show()
 
-        Assert.Equal("TR", host.Text)
+        Assert.Equal("LSL", host.Text)
         Assert.True(host.IsMdiContainer)
+        Dim lists As New List(Of String)
+        Dim look As New Timer With {.Interval = 50}
+        AddHandler look.Tick, Sub() lists.AddRange(Application.OpenForms.OfType(Of EfileMsg).
+            SelectMany(Function(d) {d.pnlEfileTR, d.pnlEfileLSL, d.pnlACA}).Where(Function(p) p.Visible).Select(Function(p) p.Name))
+        look.Start()
         Dim opened = Answered(Sub() host.mnuEfile.PerformClick())
+        look.Stop()
         Assert.Equal("E-File Here!: ", opened.Single().Substring(0, 14))
+        Assert.Equal({"pnlEfileLSL"}, lists.Distinct())
 
         host.mnuQuickHelp.PerformClick()
         Dim help = Application.OpenForms.OfType(Of QuickHelpUserControl).Single()
         Assert.NotNull(help.picHelp.Image)
         Assert.Equal(FormBorderStyle.None, help.FormBorderStyle)
-        help.Close()
+        host.mnuQuickHelp.PerformClick()
+        Assert.Empty(Application.OpenForms.OfType(Of QuickHelpUserControl))
         host.Close()
     End Sub
 
