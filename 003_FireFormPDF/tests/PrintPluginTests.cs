@@ -27,13 +27,15 @@ public class PrintPluginTests
     }
 
     /// <summary>The page's content with the content of the form XObjects it draws, where flattened fields land.</summary>
-    private static string Text(PdfReader pdf, int page)
+    private static string Text(PdfReader pdf, int page) => Encoding.Latin1.GetString(pdf.GetPageContent(page)) + XObjects(pdf.GetPageN(page));
+
+    private static string XObjects(PdfDictionary drawer)
     {
-        var text = new StringBuilder(Encoding.Latin1.GetString(pdf.GetPageContent(page)));
-        var xobjects = pdf.GetPageN(page).GetAsDict(PdfName.Resources)?.GetAsDict(PdfName.Xobject);
+        var text = new StringBuilder();
+        var xobjects = drawer.GetAsDict(PdfName.Resources)?.GetAsDict(PdfName.Xobject);
         foreach (var key in xobjects?.Keys ?? new List<PdfName>())
             if (PdfReader.GetPdfObject(xobjects.Get(key)) is PrStream stream)
-                text.Append(Encoding.Latin1.GetString(PdfReader.GetStreamBytes(stream)));
+                text.Append(Encoding.Latin1.GetString(PdfReader.GetStreamBytes(stream))).Append(XObjects(stream));
         return text.ToString();
     }
 
@@ -114,5 +116,18 @@ public class PrintPluginTests
         var jobs = Directory.GetFiles(kept).OrderBy(f => f).Select(f => new PdfReader(f)).ToList();
         Assert.Equal(2, jobs.Count);
         Assert.Contains("1.1 0 0 1 10 20 cm", Text(jobs[0], 1));
+
+        string temp = Directory.CreateDirectory(Path.Combine(kept, "temp")).FullName;
+        Environment.SetEnvironmentVariable("TMPDIR", temp);
+        try
+        {
+            new Print_1095BIRS_2025_FrVwng().Print(TwoForms, new PrintParameters { PrintType = PrintParameters.PrintTypeEnum.Preview });
+        }
+        finally
+        {
+            Environment.SetEnvironmentVariable("TMPDIR", null);
+        }
+        Assert.Contains("Green Plan", Text(new PdfReader(Directory.GetFiles(kept).OrderBy(f => f).Last()), 1));
+        Assert.DoesNotContain(Directory.GetFiles(temp), f => File.ReadAllText(f).StartsWith("%PDF"));
     }
 }

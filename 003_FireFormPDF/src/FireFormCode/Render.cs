@@ -10,8 +10,9 @@ namespace FireFormCode
 {
     /// <summary>
     /// Sends PDF files to the printer, each page moved by the offset and scaled by the size offset
-    /// so that it lands on pre-printed forms. The printer is reached through the print command named
-    /// by the setting FIREFORM_PRINT_COMMAND (an environment variable), the system's lp by default.
+    /// so that it lands on pre-printed forms, and deletes each file once it is printed. The printer is
+    /// reached through the print command named by the setting FIREFORM_PRINT_COMMAND (an environment
+    /// variable), the system's lp by default.
     /// </summary>
     public class Render
     {
@@ -41,14 +42,22 @@ namespace FireFormCode
                         throw new Exception($"{PrintCommand} failed with exit code {print.ExitCode} for {file}");
                 }
                 File.Delete(placed);
+                File.Delete(file);
             }
         }
 
-        /// <summary>A copy of the file whose pages are scaled and moved by the offsets.</summary>
+        /// <summary>
+        /// A copy of the file whose pages are scaled and moved by the offsets. Its fields are flattened
+        /// first: an imported page keeps only the page's content, not the values its fields hold.
+        /// </summary>
         private string Place(string file)
         {
             string placed = Path.GetTempFileName();
-            var reader = new PdfReader(file);
+            var source = new PdfReader(file);
+            var flat = new MemoryStream();
+            new PdfStamper(source, flat) { FormFlattening = true }.Close();
+            source.Close();
+            var reader = new PdfReader(flat.ToArray());
             using (var output = new FileStream(placed, FileMode.Create))
             {
                 var document = new Document(reader.GetPageSize(1));
