@@ -29,7 +29,7 @@ Public Class DataList
         cbPayer.DisplayMember = "EntityName1"
         cbPayer.ValueMember = "Id"
         cbPayer.DataSource = DbUtils.ExecuteSqLiteDataset(Base.DataConnString, QueryBuilder.GetPayerByFormType("W-2", 2)).Tables(0)
-        LoadPayer()
+        LoadPayer(Nothing, EventArgs.Empty)
     End Sub
 
     Private ReadOnly Property Filer As Integer
@@ -45,15 +45,39 @@ Public Class DataList
         End Get
     End Property
 
-    ''' <summary>Loads the chosen payer's W-3 under the chosen filing method, when the user picks either.</summary>
-    Private Sub LoadPayer() Handles cbPayer.SelectionChangeCommitted, cbGetEfile.SelectionChangeCommitted
-        If cbPayer.SelectedValue Is Nothing Then Return
+    Private loading As Boolean
+
+    ''' <summary>
+    ''' Loads the chosen payer's W-3 from the W-2s that the filing method box names: when the user picks a payer, and
+    ''' when the box comes to name other W-2s, by the user's pick or by the W-3 control's own switch (to a paper item
+    ''' when it shows all states or none). A plain method keeps the chosen state where its W-2s have it; an all-states
+    ''' item shows all states.
+    ''' </summary>
+    Private Sub LoadPayer(sender As Object, e As EventArgs) Handles cbPayer.SelectionChangeCommitted, cbGetEfile.SelectedIndexChanged
+        If loading OrElse cbPayer.SelectedValue Is Nothing Then Return
+        If sender Is cbGetEfile AndAlso W3.Vm.NotEfileFiling = NotEfileFiling Then
+            If cbGetEfile.SelectedIndex > 1 AndAlso W3.cbbState.SelectedIndex > 0 Then W3.cbbState.SelectedIndex = 0
+            Return
+        End If
+        loading = True
+        Dim method = cbGetEfile.SelectedIndex, state = If(sender Is cbGetEfile AndAlso method < 2, W3.cbbState.Text, "")
         W3.SetViewModel(Filer, NotEfileFiling)
         PopulateFilledW2RecipientsChange(Filer, "")
+        Dim row = W3.cbbState.FindStringExact(state)
+        If row > 0 Then
+            cbGetEfile.SelectedIndex = method
+            W3.cbbState.SelectedIndex = row
+        End If
+        loading = False
+        If W3.Vm.NotEfileFiling <> NotEfileFiling Then LoadPayer(cbPayer, e)
     End Sub
 
-    ''' <summary>The payer's finished, non-void W-2s under the filing method, of one state or of all ("").</summary>
+    ''' <summary>
+    ''' The payer's finished, non-void W-2s under the filing method, of one state or of all (""). One state moves an
+    ''' all-states item to its plain one.
+    ''' </summary>
     Public Sub PopulateFilledW2RecipientsChange(filer As Integer, stateCode As String)
+        If stateCode <> "" AndAlso cbGetEfile.SelectedIndex > 1 Then cbGetEfile.SelectedIndex -= 2
         dgvRecipFormsReadyForFiling.DataSource = DbUtils.ExecuteSqLiteDataset(Base.DataConnString,
             "SELECT be.PersNameFirst AS 'First Name', be.PersNameLast AS 'Last Name', w.AmtWages AS Wages,
                 w.StateCode1 AS 'State 1', w.StateCode2 AS 'State 2'

@@ -145,7 +145,7 @@ Partial Public Class IrsFormw3Uc
                 cbbState.DataSource = Vm.DtTaxStates
                 cbbState.DisplayMember = "StateCode"
                 cbbState.ValueMember = "Id"
-                cbbState.SelectedItem = 1
+                If cbbState.Items.Contains(1) Then cbbState.SelectedItem = 1
             End If
         Catch ex As Exception
         End Try

@@ -267,7 +267,7 @@ Partial Class IrsFormw3Uc
         '
         Me.cbIsThirdPartySickPay.Location = New System.Drawing.Point(340, 118)
         Me.cbIsThirdPartySickPay.Name = "cbIsThirdPartySickPay"
-        Me.cbIsThirdPartySickPay.Size = New System.Drawing.Size(108, 18)
+        Me.cbIsThirdPartySickPay.Size = New System.Drawing.Size(128, 18)
         Me.cbIsThirdPartySickPay.TabIndex = 12
         Me.cbIsThirdPartySickPay.Text = "Third-party sick pay"
         '

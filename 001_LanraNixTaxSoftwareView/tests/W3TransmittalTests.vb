@@ -91,6 +91,26 @@ Public Class W3TransmittalTests
         Assert.Equal("12345|", String.Join("|", Run("SELECT ControlNo, OtherEIN FROM TempW3 WHERE FilerId = @p0", filer).Rows(0).ItemArray))
     End Sub
 
+    <Fact>
+    Public Sub EfiledW2sOfOneStateShowAndSaveUnderAnEfileItem()
+        Dim host = LanraNix.TaxSoftware.View.My.MyProject.Forms.MdiHost
+        host.Show()
+        host.mnuW3.PerformClick()
+        Dim dialog = host.MdiChildren.OfType(Of DataList).Single()
+        Dim w3 = dialog.W3
+        Assert.Equal("All", w3.cbbState.Text)
+
+        w3.cbbState.SelectedIndex = w3.cbbState.FindStringExact("DE")
+        dialog.cbGetEfile.SelectedIndex = 0
+
+        Assert.Equal({"E-File", "DE", "30000.00", "1", "30000.00"},
+                     {dialog.cbGetEfile.Text, w3.cbbState.Text, w3.txtWages.Text, w3.txtTotalNumber.Text, w3.txtStateWages.Text})
+        Assert.Equal("Ed", dialog.dgvRecipFormsReadyForFiling.Rows.Cast(Of DataGridViewRow).Single().Cells(0).Value)
+        Assert.Empty(w3.Save())
+        Assert.Equal("True|30000|30000", String.Join("|", Run("SELECT IsEfile, SumWages, SumStateWages FROM TempW3 WHERE FilerId = @p0", filer).Rows(0).ItemArray))
+        host.Close()
+    End Sub
+
     <Theory>
     <InlineData(1, "", 90000.0, 2L)>
     <InlineData(0, "", 30000.0, 1L)>
@@ -108,6 +128,7 @@ Public Class W3TransmittalTests
     Public Sub KindsAndContactBoxesChangeOnlyUnderThePaperMethod()
         Dim dialog = Opened()
         Dim w3 = dialog.W3
+        w3.cbbState.SelectedIndex = w3.cbbState.FindStringExact("DE")
         dialog.cbGetEfile.SelectedIndex = 0
 
         w3.cbIsMilitary.Checked = True
