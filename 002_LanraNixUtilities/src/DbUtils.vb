@@ -26,11 +26,12 @@ Public Class DbUtils
                         If reader.FieldCount = 0 Then Continue Do
                         Dim table = ds.Tables.Add("Table" & If(ds.Tables.Count = 0, "", CStr(ds.Tables.Count)))
                         For i = 0 To reader.FieldCount - 1
-                            Dim name = reader.GetName(i), n = 0
-                            While table.Columns.Contains(name & If(n = 0, "", CStr(n)))
+                            Dim name = reader.GetName(i), unique = name, n = 0
+                            While table.Columns.Contains(unique)
                                 n += 1
+                                unique = name & n
                             End While
-                            table.Columns.Add(name & If(n = 0, "", CStr(n)), GetType(Object))
+                            table.Columns.Add(unique, GetType(Object))
                         Next
                         Dim values(reader.FieldCount - 1) As Object
                         While reader.Read()
