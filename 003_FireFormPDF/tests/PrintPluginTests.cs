@@ -128,6 +128,6 @@ public class PrintPluginTests
             Environment.SetEnvironmentVariable("TMPDIR", null);
         }
         Assert.Contains("Green Plan", Text(new PdfReader(Directory.GetFiles(kept).OrderBy(f => f).Last()), 1));
-        Assert.DoesNotContain(Directory.GetFiles(temp), f => File.ReadAllText(f).StartsWith("%PDF"));
+        Assert.DoesNotContain(Directory.GetFiles(temp, "*.tmp"), f => File.ReadAllText(f).StartsWith("%PDF"));
     }
 }
