@@ -57,14 +57,16 @@ Public Class UpdateDownload
                 ' again before going on.
                 If Me.IsDisposed Or _finished Then Return
             Else
-                ' Integer assignment rounds the Double ratio, e.g. 512 of 2048 bytes gives 25.
-                percentage = e.BytesReceived / e.TotalBytesToReceive * 100
+                ' Integer assignment rounds the Double ratio, e.g. 512 of 2048 bytes gives 25. An unknown
+                ' size (-1) leaves the percentage as it is.
+                If e.TotalBytesToReceive > 0 Then percentage = e.BytesReceived / e.TotalBytesToReceive * 100
             End If
 
         End If
     End Sub
     Private Sub DownloadFileCompleted(sender As Object, e As System.ComponentModel.AsyncCompletedEventArgs)
-        ' Only a completion with no UserState counts as the finished update; any other is ignored.
+        ' Only a completion with no UserState ends the download; any other is ignored. The window
+        ' closes either way, but only a download that neither failed nor was cancelled is the update.
         If e.UserState Is Nothing Then
             ' Must be set before Close, because FormClosing cancels the close while this flag is
             ' False.
@@ -80,11 +82,14 @@ Public Class UpdateDownload
             If Me.InvokeRequired Then
                 Dim d As New FileCompleted(AddressOf DownloadFileCompleted)
                 Me.Invoke(d, New Object() {sender, e})
-                ' Runs after the UI-thread pass above has closed the form.
-                ViewModel.MdiHostVm.BUpdate = True
             Else
 
                 Me.Close()
+                If e.Error IsNot Nothing Then
+                    MsgBox(e.Error.Message)
+                ElseIf Not e.Cancelled Then
+                    ViewModel.MdiHostVm.BUpdate = True
+                End If
             End If
 
         End If
@@ -104,11 +109,11 @@ Public Class UpdateDownload
 
 
     Private Sub bw_Dowork(ByVal sender As Object, ByVal e As System.ComponentModel.DoWorkEventArgs) Handles bw.DoWork
-        ' Reports 50 times at 500 ms, so the bar follows the download for about 25 seconds.
-        For i As Integer = 1 To 50
+        ' Reports every 500 ms until the completed download cancels the worker.
+        Do Until bw.CancellationPending
             bw.ReportProgress(percentage, percentage.ToString)
             System.Threading.Thread.Sleep(500)
-        Next
+        Loop
     End Sub
 
     Private Sub bw_ProgressChanged(ByVal sender As Object, ByVal e As System.ComponentModel.ProgressChangedEventArgs) Handles bw.ProgressChanged

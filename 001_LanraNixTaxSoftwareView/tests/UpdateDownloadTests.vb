@@ -54,6 +54,18 @@ Public Class UpdateDownloadTests
         Assert.Equal(setupBytes, File.ReadAllBytes(setupFile))
     End Sub
 
+    <Fact>
+    Public Sub AFailedDownloadIsReportedAndIsNoUpdate()
+        File.WriteAllText(Path.Combine(served, "product-1.txt"), "25.2.0.0" & vbLf & "Missing.exe" & vbLf)
+        Dim window As New UpdateDownload("25.1.0.0", 1)
+
+        Dim seen = Answered(Sub() PumpUntil(Function() window.IsDisposed), {window})
+
+        Assert.True(window.IsDisposed)
+        Assert.False(MdiHostVm.BUpdate)
+        Assert.Contains("404", Assert.Single(seen))
+    End Sub
+
     <Theory>
     <InlineData("25.2.0.0")>
     <InlineData("26.0.0.0")>
