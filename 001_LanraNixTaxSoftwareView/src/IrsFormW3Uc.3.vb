@@ -55,7 +55,7 @@ Partial Public Class IrsFormw3Uc
         'Adding handlers for the text click event for the ContactPersonUC textboxes (If not Efiled Checked)
         AddHandler txtContactPerson.Click, AddressOf ReadOnly_Click
         ' Clicking a box re-checks the filing method and locks or unlocks the contact and tax
-        ' fields together.
+        ' fields together; the sick-pay amount unlocks only while third-party sick pay is checked.
         AddHandler txtPhoneNum.Click, AddressOf ReadOnly_Click
         AddHandler FaxNumTextBox.Click, AddressOf ReadOnly_Click
         AddHandler txtEmail.Click, AddressOf ReadOnly_Click
@@ -161,6 +161,7 @@ Partial Public Class IrsFormw3Uc
         Vm.LocalWages = txtLocalWages.Text
         Vm.LocalIncome = txtLocalIncome.Text
         Vm.StateCode = cbbState.Text
+        Vm.StateId = txtStateId.Text.Trim
         Vm.TotalW2 = txtTotalNumber.Text
     End Sub
 
@@ -265,6 +266,8 @@ Partial Public Class IrsFormw3Uc
             If cbIsThirdPartySickPay.CheckState Then
                 txtIncomeBySickPay.ReadOnly = False
                 txtIncomeBySickPay.Enabled = True
+            Else
+                txtIncomeBySickPay.ReadOnly = True
             End If
         Else
             txtIncomeBySickPay.ReadOnly = True
@@ -360,7 +363,7 @@ Partial Public Class IrsFormw3Uc
                 .txtOtherEIN.ReadOnly = False
                 .txtEstablishmentNumber.ReadOnly = False
                 .txtControlNumber.ReadOnly = False
-                .txtIncomeBySickPay.ReadOnly = False
+                .txtIncomeBySickPay.ReadOnly = Not cbIsThirdPartySickPay.Checked
                 .txtContactPerson.Enabled = True
                 .txtPhoneNum.Enabled = True
                 .FaxNumTextBox.Enabled = True

@@ -72,6 +72,7 @@ Public Class W3TransmittalTests
         Assert.Equal(1, dialog.dgvRecipFormsReadyForFiling.Rows.Count)
 
         w3.txtControlNumber.Text = "12345"
+        w3.txtStateId.Text = "PA-777"
         w3.txtContactPerson.Text = "Kim Boss"
         w3.Is941CheckBox.Checked = False
         w3.Is944CheckBox.Checked = True
@@ -88,7 +89,7 @@ Public Class W3TransmittalTests
         reloaded.txtOtherEIN.Text = "12-34"
         Assert.Equal({"OtherEin"}, reloaded.Save().Keys)
         Assert.Equal("Kim Boss", Run("SELECT CompContactName FROM BusinessEntity WHERE Id = (SELECT FilerEntityId FROM Filer WHERE Id = @p0)", filer).Rows(0)(0))
-        Assert.Equal("12345|", String.Join("|", Run("SELECT ControlNo, OtherEIN FROM TempW3 WHERE FilerId = @p0", filer).Rows(0).ItemArray))
+        Assert.Equal("12345||PA-777", String.Join("|", Run("SELECT ControlNo, OtherEIN, StateId FROM TempW3 WHERE FilerId = @p0", filer).Rows(0).ItemArray))
     End Sub
 
     <Fact>

@@ -39,6 +39,7 @@ Namespace ViewModel
         Public Property DeferredCompensation As String
         Public Property IncomeBySickPay As String
         Public Property StateCode As String
+        Public Property StateId As String
         Public Property StateWages As String
         Public Property StateIncome As String
         Public Property LocalWages As String
@@ -110,7 +111,7 @@ Namespace ViewModel
                 {"@SumMedicareTWH", Amount(MedicareTax)}, {"@SumSSTips", Amount(SsTips)}, {"@SumAllocatedTips", Amount(AllocatedTips)},
                 {"@SumDependentCareBenefits", Amount(DependentCareBenefits)}, {"@SumNonqualifiedPlans", Amount(NonqualifiedPlans)},
                 {"@SumDeferred", Amount(DeferredCompensation)}, {"@AmtThirdPartyIncomeTax", Amount(IncomeBySickPay)},
-                {"@StateCode", StateCode}, {"@SumStateWages", Amount(StateWages)}, {"@SumStateTax", Amount(StateIncome)},
+                {"@StateCode", StateCode}, {"@StateId", StateId}, {"@SumStateWages", Amount(StateWages)}, {"@SumStateTax", Amount(StateIncome)},
                 {"@SumLocalWages", Amount(LocalWages)}, {"@SumLocalTax", Amount(LocalIncome)}, {"@IsEfile", EfileOf(NotEfileFiling)},
                 {"@ContactName", ContactPerson}, {"@Phone", PhoneNum}, {"@ContactEmail", Email},
                 {"@KindOfPayer", KindOfPayer}, {"@KindOfEmployer", KindOfEmployer}}
@@ -119,11 +120,11 @@ Namespace ViewModel
                 INSERT INTO TempW3 (FilerId, ControlNo, IsSickPay, W2Num, Establishment, OtherEIN, OfficeOnly, EmployerFaxNum,
                     SumWages, SumFedIncomeTWH, SumSSWages, SumSSTWH, SumMedicareWagesTips, SumMedicareTWH, SumSSTips,
                     SumAllocatedTips, SumDependentCareBenefits, SumNonqualifiedPlans, SumDeferred, AmtThirdPartyIncomeTax,
-                    StateCode, SumStateWages, SumStateTax, SumLocalWages, SumLocalTax, IsEfile)
+                    StateCode, StateId, SumStateWages, SumStateTax, SumLocalWages, SumLocalTax, IsEfile)
                 VALUES (@FilerId, @ControlNo, @IsSickPay, @W2Num, @Establishment, @OtherEIN, @OfficeOnly, @Fax,
                     @SumWages, @SumFedIncomeTWH, @SumSSWages, @SumSSTWH, @SumMedicareWagesTips, @SumMedicareTWH, @SumSSTips,
                     @SumAllocatedTips, @SumDependentCareBenefits, @SumNonqualifiedPlans, @SumDeferred, @AmtThirdPartyIncomeTax,
-                    @StateCode, @SumStateWages, @SumStateTax, @SumLocalWages, @SumLocalTax, @IsEfile);
+                    @StateCode, @StateId, @SumStateWages, @SumStateTax, @SumLocalWages, @SumLocalTax, @IsEfile);
                 UPDATE BusinessEntity SET CompContactName = @ContactName, Phone = @Phone, Fax = @Fax, CompContactEmail = @ContactEmail,
                     CompKindOfPayer = @KindOfPayer, CompKindOfEmployer = @KindOfEmployer
                 WHERE Id = (SELECT FilerEntityId FROM Filer WHERE Id = @FilerId);
