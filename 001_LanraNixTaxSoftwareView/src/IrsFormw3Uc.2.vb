@@ -140,11 +140,12 @@ Partial Public Class IrsFormw3Uc
     Private Sub LoadStates()
         Try
             cbbState.DataSource = Nothing
-            ' The combo stays unbound unless the table has more than one row.
+            ' The combo stays unbound unless the table has more than one row. Its members are set
+            ' first, so the change event of the binding already reads an Id.
             If Vm.DtTaxStates.Rows.Count > 1 Then
-                cbbState.DataSource = Vm.DtTaxStates
                 cbbState.DisplayMember = "StateCode"
                 cbbState.ValueMember = "Id"
+                cbbState.DataSource = Vm.DtTaxStates
                 If cbbState.Items.Contains(1) Then cbbState.SelectedItem = 1
             End If
         Catch ex As Exception

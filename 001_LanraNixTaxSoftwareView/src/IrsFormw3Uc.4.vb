@@ -5,8 +5,8 @@ Partial Public Class IrsFormw3Uc
     Inherits System.Windows.Forms.UserControl
 
     ''' <summary>
-    ''' Runs on every state change. It loads the matching row's totals, then sets the parent's
-    ''' filing method even when loading fails.
+    ''' Runs on every state change. It loads the matching row's totals, showing any error, then
+    ''' sets the parent's filing method even when loading fails.
     ''' </summary>
     Private Sub cbbState_SelectedValueChanged(sender As Object, e As EventArgs) Handles cbbState.SelectedValueChanged
         Try
@@ -40,7 +40,7 @@ Partial Public Class IrsFormw3Uc
                 Next
             End If
         Catch ex As Exception
-
+            MsgBox(ex.Message, MsgBoxStyle.Exclamation + MsgBoxStyle.ApplicationModal, "W-3")
         End Try
         ' A separate Try, so the filing method is still set after a load error.
         Try
