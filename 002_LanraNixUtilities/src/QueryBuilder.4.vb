@@ -268,10 +268,10 @@ Partial Public Class QueryBuilder
                 MAX(case w2c.CorrectCodeD when 'EE' then 1 else 0 end) as 'CorrectHasEE' 
                 from vwFilers f inner join Recipient r on f.Id = r.FilerId 
                 inner join viewFormW2CPerRecipientPerFiler w2c on r.Id = w2c.PERSID 
-                where f.Id = " & filerId & " and w2c.YearCorrected = '" & Replace(yearCorrected, "'", "''") & "' "
+                where f.Id = " & filerId & " and w2c.YearCorrected = '" & Replace(yearCorrected, "'", "''") & "' and w2c.IsPrinted = 1 "
 
-    ' This repeats the state filter used in the money subquery, so both subqueries read the same
-    ' statements apart from the IsPrinted test.
+    ' This repeats the printed and state filters of the money subquery, so both subqueries read
+    ' the same statements.
     If statecodeCorrected.Length > 0 Then
       SqlText = SqlText + " And ((w2c.StateCode1Correct = '" + Replace(statecodeCorrected, "'", "''") + "' and w2c.StateCode1Reported = '" + Replace(statecode, "'", "''") + "') or (w2c.StateCode2Correct = '" + Replace(statecodeCorrected, "'", "''") + "' and w2c.StateCode2Reported = '" + Replace(statecode, "'", "''") + "')) "
     End If

@@ -175,14 +175,14 @@ Public Class QueryBuilderTests
         Assert.Equal(300.0, CDbl(all("SumWagesReported")))
         Assert.Equal(400.0, CDbl(all("SumWagesCorrect")))
         Assert.Equal(84.0, CDbl(all("SumStateTaxReported")))
-        Assert.Equal(15.0, CDbl(all("SumCodeAmtReported")))
-        Assert.Equal(3.0, CDbl(all("HasCodeCorrect")))
+        Assert.Equal(10.0, CDbl(all("SumCodeAmtReported")))
+        Assert.Equal(2.0, CDbl(all("HasCodeCorrect")))
         Assert.Equal("98-7654321", all("EinCorrect"))
         Assert.Equal(2L, all("w2cNum"))
 
         Dim pa = db.Run(QueryBuilder.GetW3CTaxDataForPrinting(CInt(filer), "PA", "1", "PA", "2", "2024", 1)).Rows(0)
         Assert.Equal(200.0, CDbl(pa("SumWagesReported")))
-        Assert.Equal(14.0, CDbl(pa("SumCodeAmtCorrect")))
+        Assert.Equal(7.0, CDbl(pa("SumCodeAmtCorrect")))
         Assert.Equal("PA", pa("StateCodeCorrect"))
         Assert.Empty(db.Run(QueryBuilder.GetW3CTaxDataForPrinting(CInt(filer), "DE", "", "PA", "", "2024", 1)).Rows)
     End Sub
