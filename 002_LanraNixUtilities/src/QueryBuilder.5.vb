@@ -8,7 +8,7 @@ Partial Public Class QueryBuilder
         ' The batch holds several statements and must be run as one multi-statement command. The
         ' drop and create sit in one transaction so the view is replaced when the batch commits.
         Dim script As String = "BEGIN TRANSACTION;
-				DROP VIEW viewForm1094CPerRecipientPerFiler;
+				DROP VIEW IF EXISTS viewForm1094CPerRecipientPerFiler;
 				CREATE VIEW viewForm1094CPerRecipientPerFiler AS
                 SELECT Filer.Id AS COMPFEDID,
                        FilerEntity.EntityName1 AS P_NAME, FilerEntity.EntityName2 AS P_NAME2, FilerEntity.TaxId AS FEDERALID,
@@ -237,7 +237,7 @@ Partial Public Class QueryBuilder
         If formType <> "W-2" Then
             script &= " and frm.IsCorrected = 0 "
         Else
-            script &= " and (frm.AmtWages NOT NULL OR frm.AmtWages <> '') "
+            script &= " and (frm.AmtWages NOT NULL AND frm.AmtWages <> '') "
         End If
 
         ' An isEfile value other than 0 or 1 adds no e-file filter, so both flagged and unflagged

@@ -214,6 +214,8 @@ Public Class QueryBuilderTests
             Where(Function(m) m.IsStatic AndAlso m.GetParameters().Length = 0 AndAlso
                               (m.Name.StartsWith("CreateView") OrElse m.Name.StartsWith("ModifyView"))).ToList()
         Assert.Equal(29, scripts.Count)
+        ' A database made before the 1094-C view existed.
+        db.Run("DROP VIEW viewForm1094CPerRecipientPerFiler")
         For Each m In scripts
             db.Run(CStr(m.Invoke(Nothing, Nothing)))
         Next
