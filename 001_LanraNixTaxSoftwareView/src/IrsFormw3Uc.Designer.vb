@@ -76,6 +76,77 @@ Partial Class IrsFormw3Uc
     Public WithEvents Label36 As Label
     Public WithEvents txtTotalNumber As TextBox
     Public WithEvents txtEstablishmentNumber As TextBox
+    Friend WithEvents Panel20 As Panel
+    Public WithEvents Label9 As Label
+    Friend WithEvents Panel27 As Panel
+    Public WithEvents txtThirdPartySickPay As TextBox
+    Public WithEvents Label86 As Label
+    Public WithEvents Label87 As Label
+    Public WithEvents txtIncomeBySickPay As TextBox
+    Friend WithEvents Panel29 As Panel
+    Public WithEvents txtStateId As TextBox
+    Public WithEvents Label89 As Label
+    Public WithEvents Label90 As Label
+    Public WithEvents Label91 As Label
+    Public WithEvents cbbState As ComboBox
+    Public WithEvents Label93 As Label
+    Public WithEvents Label92 As Label
+    Public WithEvents txtStateWages As TextBox
+    Public WithEvents Label94 As Label
+    Friend WithEvents Panel30 As Panel
+    Friend WithEvents Panel31 As Panel
+    Public WithEvents Label95 As Label
+    Public WithEvents Label97 As Label
+    Public WithEvents txtStateIncome As TextBox
+    Friend WithEvents Panel32 As Panel
+    Public WithEvents Label99 As Label
+    Public WithEvents txtLocalWages As TextBox
+    Public WithEvents Label101 As Label
+    Public WithEvents Label98 As Label
+    Public WithEvents txtLocalIncome As TextBox
+    Public WithEvents Label103 As Label
+    Friend WithEvents Panel33 As Panel
+    Public WithEvents txtContactPerson As TextBox
+    Public WithEvents Label104 As Label
+    Friend WithEvents Panel34 As Panel
+    Public WithEvents FaxNumTextBox As TextBox
+    Public WithEvents Label61 As Label
+    Friend WithEvents Panel35 As Panel
+    Public WithEvents Label105 As Label
+    Public WithEvents txtPhoneNum As TextBox
+    Friend WithEvents Panel36 As Panel
+    Public WithEvents Label108 As Label
+    Public WithEvents txtOfficeOnly As TextBox
+    Friend WithEvents Panel37 As Panel
+    Public WithEvents txtEmail As TextBox
+    Public WithEvents Label106 As Label
+    Public WithEvents txtDeferredCompensation As TextBox
+    Public WithEvents Label110 As Label
+    Public WithEvents Label39 As Label
+    Public WithEvents Label10 As Label
+    Friend WithEvents Is941CheckBox As CheckBox
+    Public WithEvents Label40 As Label
+    Friend WithEvents Is944CheckBox As CheckBox
+    Public WithEvents Label44 As Label
+    Friend WithEvents Is943CheckBox As CheckBox
+    Public WithEvents Label48 As Label
+    Friend WithEvents cbIsMilitary As CheckBox
+    Public WithEvents Label52 As Label
+    Friend WithEvents IsCt1CheckBox As CheckBox
+    Friend WithEvents cbIsMedicare As CheckBox
+    Friend WithEvents IsHouseholdCheckBox As CheckBox
+    Public WithEvents Label49 As Label
+    Public WithEvents Label53 As Label
+    Public WithEvents Label51 As Label
+    Public WithEvents Label50 As Label
+    Public WithEvents Label54 As Label
+    Public WithEvents Label56 As Label
+    Public WithEvents Label55 As Label
+    Public WithEvents Label59 As Label
+    Friend WithEvents Panel7 As Panel
+    Friend WithEvents pnDivider1 As Panel
+    Public WithEvents Label24 As Label
+    Public WithEvents Label15 As Label
 
     'NOTE: The following procedure is required by the Windows Form Designer
     'It can be modified using the Windows Form Designer.
