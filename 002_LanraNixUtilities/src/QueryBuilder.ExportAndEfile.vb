@@ -7,7 +7,7 @@ Partial Public Class QueryBuilder
     Public Shared Function CreateView1094C() As String
         ' The batch holds several statements and must be run as one multi-statement command. The
         ' drop and create sit in one transaction so the view is replaced when the batch commits.
-        Dim script As String = "BEGIN TRANSACTION;
+        Return "BEGIN TRANSACTION;
 				DROP VIEW IF EXISTS viewForm1094CPerRecipientPerFiler;
 				CREATE VIEW viewForm1094CPerRecipientPerFiler AS
                 SELECT Filer.Id AS COMPFEDID,
@@ -66,7 +66,6 @@ Partial Public Class QueryBuilder
                        IrsFormData1094C AS t94c ON Filer.Id = t94c.FilerId
                  ORDER BY P_NAME;
 				 COMMIT;"
-        Return script
     End Function
 
     ''' <summary>
@@ -75,24 +74,21 @@ Partial Public Class QueryBuilder
     Public Shared Function UpdateAcaTestSites() As String
         ' Matches the CodeNumber string exactly, spaces included. If no row has it, nothing
         ' changes.
-        Dim script = "UPDATE SoftwareProductKey SET PartnerSite = 'testsite.partner.example' WHERE CodeNumber = '8496 3241 TEST';"
-        Return script
+        Return "UPDATE SoftwareProductKey SET PartnerSite = 'testsite.partner.example' WHERE CodeNumber = '8496 3241 TEST';"
     End Function
 
     ''' <summary>
     ''' Sets the partner site of the LaserLink test product key in the SoftwareProductKey table.
     ''' </summary>
     Public Shared Function UpdateLaserLinkTestSites() As String
-        Dim script = "UPDATE SoftwareProductKey SET PartnerSite = 'testsite.partner.example' WHERE CodeNumber = '1762 1395 TEST';"
-        Return script
+        Return "UPDATE SoftwareProductKey SET PartnerSite = 'testsite.partner.example' WHERE CodeNumber = '1762 1395 TEST';"
     End Function
 
     ''' <summary>
     ''' Sets the partner site of the TR test product key in the SoftwareProductKey table.
     ''' </summary>
     Public Shared Function UpdateTrTestSites() As String
-        Dim script = "UPDATE SoftwareProductKey SET PartnerSite = 'testsite.partner.example' WHERE CodeNumber = '6184 5972 TEST';"
-        Return script
+        Return "UPDATE SoftwareProductKey SET PartnerSite = 'testsite.partner.example' WHERE CodeNumber = '6184 5972 TEST';"
     End Function
 
     ''' <summary>
@@ -101,12 +97,11 @@ Partial Public Class QueryBuilder
     ''' insert. Id 14 is written as given.
     ''' </summary>
     Public Shared Function UpdateLaserLinkXlTestSites() As String
-        Dim script = "INSERT INTO SoftwareProductKey(Id, CodeNumber, PartnerName, PartnerSite, SoftwareTitle) 
+        Return "INSERT INTO SoftwareProductKey(Id, CodeNumber, PartnerName, PartnerSite, SoftwareTitle) 
             SELECT 14, '3581 7246 TEST', 'Testsite LLXL', 'testsite.partner.example', 'LSL' 
             WHERE NOT EXISTS(SELECT 1 FROM SoftwareProductKey 
             WHERE CodeNumber = '3581 7246 TEST' AND PartnerName = 'Testsite LLXL' 
             AND PartnerSite = 'testsite.partner.example' AND SoftwareTitle = 'LSL');"
-        Return script
     End Function
 
     ''' <summary>
@@ -125,8 +120,7 @@ Partial Public Class QueryBuilder
         ' TempExportPayer row Id once.
         Const sql1 As String = "SELECT RFIN AS TIN, RName1 AS 'Full Name', RName2 AS 'Alternate Name' from TempExportPayer WHERE PId = "
         Const sql2 As String = " GROUP BY Id;"
-        Dim script = sql1 & filterId & sql2
-        Return script
+        Return sql1 & filterId & sql2
     End Function
 
     ''' <summary>
@@ -151,14 +145,13 @@ Partial Public Class QueryBuilder
     ''' Both values are Integers, so only digits and a minus sign can reach the SQL text.
     ''' </summary>
     Public Shared Function GetRecipientsOfPayersToExport(filerId As Integer, isExport As Integer) As String
-        Dim sql As String = "Select Filer.Id As COMPFEDID, FilerEntity.EntityName1 As P_NAME,  
+        Return "Select Filer.Id As COMPFEDID, FilerEntity.EntityName1 As P_NAME,  
                 RecipientEntity.Id as Id, RecipientEntity.CompIsSelfComp 
                 FROM BusinessEntity AS RecipientEntity INNER JOIN 
                 Recipient ON RecipientEntity.Id = Recipient.RecipientEntityId INNER JOIN 
                 Filer ON Recipient.FilerId = Filer.Id INNER JOIN 
                 BusinessEntity AS FilerEntity ON Filer.FilerEntityId = FilerEntity.Id 
                 WHERE Filer.Id = " & filerId & " AND RecipientEntity.CompIsSelfComp = " & isExport
-        Return sql
     End Function
 
     ''' <summary>
@@ -166,11 +159,10 @@ Partial Public Class QueryBuilder
     ''' otherwise the result is empty.
     ''' </summary>
     Public Shared Function GetSinglePayerToExport(filerId As Integer, isExport As Integer) As String
-        Dim sql As String = "SELECT Filer.Id AS COMPFEDID, FilerEntity.Id as Id 
+        Return "SELECT Filer.Id AS COMPFEDID, FilerEntity.Id as Id 
                 FROM BusinessEntity AS FilerEntity 
                 INNER JOIN Filer ON Filer.FilerEntityId = FilerEntity.Id 
                 WHERE Filer.Id = " & filerId & " AND FilerEntity.CompIsSelfComp = " & isExport
-        Return sql
     End Function
 
     ''' <summary>
@@ -368,7 +360,7 @@ Partial Public Class QueryBuilder
     ''' PName is null whenever EntityName2 is null, because || with a null yields null.
     ''' </summary>
     Public Shared Function CollectRecipientsOfPayerToExport(ByVal formId As Integer) As String
-        Dim sql As String = "SELECT rbus.Id, pbus.Id as PId, 'Payers_Recipients' as FormType, pbus.TaxId as PFIN, 
+        Return "SELECT rbus.Id, pbus.Id as PId, 'Payers_Recipients' as FormType, pbus.TaxId as PFIN, 
                 pbus.EntityName1 || ' ' || pbus.EntityName2 as PName, 
 	            pbus.AddressStreetLine1 as PAddress1, pbus.AddressStreetLine2 as PAddress2, 
 	            pbus.AddressCity as PCity, pbus.AddressStateOrProvince as PState, 
@@ -383,8 +375,6 @@ Partial Public Class QueryBuilder
                          Filer f ON r.FilerId = f.Id INNER JOIN
                          BusinessEntity pbus ON f.FilerEntityId = pbus.Id    
                          WHERE f.id = " & formId
-
-        Return sql
     End Function
 
     ''' <summary>
@@ -393,7 +383,7 @@ Partial Public Class QueryBuilder
     ''' up.
     ''' </summary>
     Public Shared Function CollectRecipientsToExport(ByVal formId As Integer) As String
-        Dim sql As String = "SELECT rbus.Id, pbus.Id as PId, 'Payers_Recipients' as FormType, pbus.TaxId as PFIN, 
+        Return "SELECT rbus.Id, pbus.Id as PId, 'Payers_Recipients' as FormType, pbus.TaxId as PFIN, 
                 pbus.EntityName1 || ' ' || pbus.EntityName2 as PName, 
 	            pbus.AddressStreetLine1 as PAddress1, pbus.AddressStreetLine2 as PAddress2, 
 	            pbus.AddressCity as PCity, pbus.AddressStateOrProvince as PState, 
@@ -408,8 +398,6 @@ Partial Public Class QueryBuilder
                          Filer f ON r.FilerId = f.Id INNER JOIN
                          BusinessEntity pbus ON f.FilerEntityId = pbus.Id    
                          WHERE r.id = " & formId
-
-        Return sql
     End Function
 
     ''' <summary>
@@ -490,14 +478,13 @@ Partial Public Class QueryBuilder
     ''' column changes made here never reach databases that already have the table.
     ''' </summary>
     Public Shared Function CreateFilingDeadlineTable() As String
-        Dim sql As String = "CREATE TABLE IF NOT EXISTS FilingDeadlines (
+        Return "CREATE TABLE IF NOT EXISTS FilingDeadlines (
                 Id               INTEGER      PRIMARY KEY AUTOINCREMENT NOT NULL,
                 FormType         VARCHAR (20),
                 RecipientCopy    VARCHAR (25),
                 PaperFiling      VARCHAR (25),
                 ElectronicFiling VARCHAR (25),
                 SoftwareVersion  VARCHAR (25));"
-        Return sql
     End Function
 
     ''' <summary>
@@ -506,7 +493,7 @@ Partial Public Class QueryBuilder
     ''' makes those text comparisons ignore ASCII case.
     ''' </summary>
     Public Shared Function CreateTempW3() As String
-        Dim sql As String = "DROP TABLE IF EXISTS TempW3;
+        Return "DROP TABLE IF EXISTS TempW3;
 				CREATE TABLE TempW3 (
                 Id                       INTEGER         PRIMARY KEY AUTOINCREMENT NOT NULL,
                 FilerId                  INT,
@@ -549,6 +536,5 @@ Partial Public Class QueryBuilder
                 SumLocalWages            DECIMAL (16, 2),
                 SumLocalTax              DECIMAL (16, 2),
                 IsEfile                  BOOLEAN);"
-        Return sql
     End Function
 End Class

@@ -1,5 +1,3 @@
-Imports System.Text
-
 Partial Public Class QueryBuilder
 
     ''' <summary>
@@ -13,7 +11,6 @@ Partial Public Class QueryBuilder
     ''' that filer's finished forms.
     ''' </summary>
     Public Shared Function ModifyView1099BTotals() As String
-        Dim hsql As New StringBuilder
         ' DROP VIEW has no IF EXISTS, so this script errors when the view is not there yet.
         ' IsFinished is in the GROUP BY, so finished and unfinished forms fall into separate
         ' groups. HAVING then keeps only the finished group. A filer whose recipients have no form
@@ -21,7 +18,7 @@ Partial Public Class QueryBuilder
         ' true. The name, office and tax-id columns are grouped only so they can be selected;
         ' Filer.Id is what splits the rows. COUNT(FilerEntity.Phone) counts the joined form rows
         ' whose filer phone is not NULL.
-        hsql.Append("BEGIN TRANSACTION;
+        Return "BEGIN TRANSACTION;
 			DROP VIEW IrsForm1099bTotals;
             CREATE VIEW IrsForm1099bTotals AS
             SELECT Filer.Id, FilerEntity.EntityName1 AS P_NAME, b99.IsFinished AS FINISHED, FilerEntity.EntityName2 AS P_NAME2, 
@@ -42,9 +39,7 @@ Partial Public Class QueryBuilder
                          IrsFormData1099b AS b99 ON Recipient.Id = b99.RecipientId
             GROUP BY FilerEntity.EntityName1, FilerEntity.EntityName2, FilerEntity.CompOfficeCode, FilerEntity.TaxId, b99.IsFinished, Filer.Id
             HAVING b99.IsFinished = 1;
-            COMMIT;")
-
-        Return hsql.ToString()
+            COMMIT;"
 
     End Function
 
@@ -54,7 +49,7 @@ Partial Public Class QueryBuilder
         ' totalForms is 0 and Id and the SUM columns are NULL, because SUM over no rows is NULL
         ' even with IfNull inside it. IfNull(0, 0) is always 0, so FederalIncomeTaxWithheld is 0
         ' whenever any forms match.
-        Dim hsql = "SELECT f.Id As Id, COUNT(1) AS totalForms,
+        Dim sql = "SELECT f.Id As Id, COUNT(1) AS totalForms,
                                             SUM(IfNull(0, 0)) AS FederalIncomeTaxWithheld,
                                             SUM(IfNull(frm.AmtDebt, 0)) AS TotalAmount,
                                             0 AS WithNEC
@@ -63,13 +58,13 @@ Partial Public Class QueryBuilder
                                             INNER JOIN IrsFormData1099C frm ON r.Id = frm.RecipientId
                                             WHERE f.Id = @FilerId "
         ' The filter is appended after the WHERE clause, so it must start with "and". It depends
-        ' on hsql ending in a space.
+        ' on sql ending in a space.
         If filingMethod = "0" Then
             filter = " and frm.IsEFile = 1 "
         ElseIf filingMethod = "1" Then
             filter = " and frm.IsEFile = 0 "
         End If
-        Return If(String.IsNullOrWhiteSpace(filter), hsql, hsql & filter)
+        Return If(String.IsNullOrWhiteSpace(filter), sql, sql & filter)
 
     End Function
 
@@ -78,8 +73,7 @@ Partial Public Class QueryBuilder
     ''' filer's finished 1099-C forms are totalled.
     ''' </summary>
     Public Shared Function ModifyView1099CTotals() As String
-        Dim hsql As New StringBuilder
-        hsql.Append("BEGIN TRANSACTION;
+        Return "BEGIN TRANSACTION;
 				DROP VIEW IrsForm1099cTotals;
                 CREATE VIEW IrsForm1099cTotals AS
                 SELECT Filer.Id, FilerEntity.EntityName1 AS P_NAME, c99.IsFinished AS FINISHED, FilerEntity.EntityName2 AS P_NAME2, 
@@ -93,9 +87,7 @@ Partial Public Class QueryBuilder
                          IrsFormData1099c AS c99 ON Recipient.Id = c99.RecipientId
                 GROUP BY FilerEntity.EntityName1, FilerEntity.EntityName2, FilerEntity.CompOfficeCode, FilerEntity.TaxId, c99.IsFinished, Filer.Id
                 HAVING c99.IsFinished = 1;
-                COMMIT;")
-
-        Return hsql.ToString()
+                COMMIT;"
 
     End Function
 
@@ -105,7 +97,7 @@ Partial Public Class QueryBuilder
         ' TotalAmount adds six separate column sums. For example, dividends of 100 and 40 plus
         ' capital of 60 give 140 + 60 = 200. Each SUM wraps IfNull, so one NULL column does not
         ' blank the total while forms exist. With no matching forms the whole expression is NULL.
-        Dim hsql = "SELECT f.Id As Id, COUNT(1) AS totalForms,
+        Dim sql = "SELECT f.Id As Id, COUNT(1) AS totalForms,
                                             SUM(IfNull(frm.AmtFederalTax, 0)) AS FederalIncomeTaxWithheld,
                                             SUM(IfNull(frm.AmtTotalDividends, 0)) +
                                             SUM(IfNull(frm.AmtTotalCapital, 0)) +
@@ -123,7 +115,7 @@ Partial Public Class QueryBuilder
         ElseIf filingMethod = "1" Then
             filter = " and frm.IsEFile = 0 "
         End If
-        Return If(String.IsNullOrWhiteSpace(filter), hsql, hsql & filter)
+        Return If(String.IsNullOrWhiteSpace(filter), sql, sql & filter)
 
     End Function
 
@@ -132,8 +124,7 @@ Partial Public Class QueryBuilder
     ''' not already exist.
     ''' </summary>
     Public Shared Function ModifyView1099DivTotals() As String
-        Dim hsql As New StringBuilder
-        hsql.Append("BEGIN TRANSACTION;
+        Return "BEGIN TRANSACTION;
 				DROP VIEW IrsForm1099DivTotals;
                 CREATE VIEW IrsForm1099DivTotals AS
                 SELECT Filer.Id, FilerEntity.EntityName1 AS P_NAME, div.IsFinished AS FINISHED, FilerEntity.EntityName2 AS P_NAME2, 
@@ -154,9 +145,7 @@ Partial Public Class QueryBuilder
             LEFT OUTER JOIN IrsFormData1099Div AS div ON Recipient.Id = div.RecipientId 
             GROUP BY FilerEntity.EntityName1, FilerEntity.EntityName2, FilerEntity.CompOfficeCode, FilerEntity.TaxId, div.IsFinished, Filer.Id 
             HAVING div.IsFinished = 1;
-            COMMIT;")
-
-        Return hsql.ToString()
+            COMMIT;"
 
     End Function
 
@@ -186,7 +175,7 @@ Partial Public Class QueryBuilder
     ''' </summary>
     Public Shared Function Get1099GDataForAll(ByRef filingMethod As String) As String
         Dim filter = String.Empty
-        Dim hsql = "SELECT f.Id As Id, COUNT(1) AS totalForms,
+        Dim sql = "SELECT f.Id As Id, COUNT(1) AS totalForms,
                                             SUM(IfNull(frm.AmtFederalTax, 0)) AS FederalIncomeTaxWithheld,
                                             SUM(IfNull(0, 0)) AS TotalAmount,
                                             0 AS WithNEC
@@ -199,7 +188,7 @@ Partial Public Class QueryBuilder
         ElseIf filingMethod = "1" Then
             filter = " and frm.IsEFile = 0 "
         End If
-        Return If(String.IsNullOrWhiteSpace(filter), hsql, hsql & filter)
+        Return If(String.IsNullOrWhiteSpace(filter), sql, sql & filter)
 
     End Function
 
@@ -208,8 +197,7 @@ Partial Public Class QueryBuilder
     ''' does not already exist.
     ''' </summary>
     Public Shared Function ModifyView1099GTotals() As String
-        Dim hsql As New StringBuilder
-        hsql.Append("BEGIN TRANSACTION;
+        Return "BEGIN TRANSACTION;
 				DROP VIEW IrsForm1099GTotals;
                 CREATE VIEW IrsForm1099GTotals AS
                 SELECT Filer.Id, FilerEntity.EntityName1 AS P_NAME, g99.IsFinished AS FINISHED, FilerEntity.EntityName2 AS P_NAME2, 
@@ -226,9 +214,7 @@ Partial Public Class QueryBuilder
                          IrsFormData1099G AS g99 ON Recipient.Id = g99.RecipientId
                 GROUP BY FilerEntity.EntityName1, FilerEntity.EntityName2, FilerEntity.CompOfficeCode, FilerEntity.TaxId, g99.IsFinished, Filer.Id
                 HAVING g99.IsFinished = 1;
-                COMMIT;")
-
-        Return hsql.ToString()
+                COMMIT;"
 
     End Function
 
@@ -326,7 +312,7 @@ Partial Public Class QueryBuilder
     Public Shared Function Get1099IntDataForAll(ByRef filingMethod As String) As String
 
         Dim filter = String.Empty
-        Dim hsql = "SELECT f.Id As Id, COUNT(1) AS totalForms,
+        Dim sql = "SELECT f.Id As Id, COUNT(1) AS totalForms,
                                             SUM(IfNull(frm.FederalIncome, 0)) AS FederalIncomeTaxWithheld,
                                             SUM(IfNull(frm.InterestIncome, 0)) +
                                             SUM(IfNull(frm.USSavingsAndTreas, 0)) +
@@ -344,7 +330,7 @@ Partial Public Class QueryBuilder
         ElseIf filingMethod = "1" Then
             filter = " and frm.IsEFile = 0 "
         End If
-        Return If(String.IsNullOrWhiteSpace(filter), hsql, hsql & filter)
+        Return If(String.IsNullOrWhiteSpace(filter), sql, sql & filter)
 
     End Function
 
@@ -353,8 +339,7 @@ Partial Public Class QueryBuilder
     ''' view does not already exist.
     ''' </summary>
     Public Shared Function ModifyView1099IntTotals() As String
-        Dim hsql As New StringBuilder
-        hsql.Append("BEGIN TRANSACTION;
+        Return "BEGIN TRANSACTION;
 			DROP VIEW IrsForm1099IntTotals;
             CREATE VIEW IrsForm1099IntTotals AS
             SELECT Filer.Id, FilerEntity.EntityName1 AS P_NAME, int99.IsFinished AS FINISHED, FilerEntity.EntityName2 AS P_NAME2, 
@@ -373,9 +358,7 @@ Partial Public Class QueryBuilder
                          IrsFormData1099Int AS int99 ON Recipient.Id = int99.RecipientId
             GROUP BY FilerEntity.EntityName1, FilerEntity.EntityName2, FilerEntity.CompOfficeCode, FilerEntity.TaxId, int99.IsFinished, Filer.Id
             HAVING int99.IsFinished = 1;
-            COMMIT;")
-
-        Return hsql.ToString()
+            COMMIT;"
 
     End Function
 
@@ -386,7 +369,7 @@ Partial Public Class QueryBuilder
     Public Shared Function Get1099MiscDataForAll(ByRef filingMethod As String) As String
 
         Dim filter = String.Empty
-        Dim hsql = "SELECT f.Id As Id, COUNT(1) AS totalForms,
+        Dim sql = "SELECT f.Id As Id, COUNT(1) AS totalForms,
                                                 SUM(IfNull(frm.AmtFederalIncomeTaxWithheld, 0)) AS FederalIncomeTaxWithheld,
                                                 SUM(IfNull(frm.AmtRent, 0)) + 
                                                 SUM(IfNull(frm.AmtRoyalties, 0)) + 
@@ -407,7 +390,7 @@ Partial Public Class QueryBuilder
         ElseIf filingMethod = "1" Then
             filter = " and frm.IsEFile = 0 "
         End If
-        Return If(String.IsNullOrWhiteSpace(filter), hsql, hsql & filter)
+        Return If(String.IsNullOrWhiteSpace(filter), sql, sql & filter)
 
     End Function
 
@@ -416,8 +399,7 @@ Partial Public Class QueryBuilder
     ''' view does not already exist.
     ''' </summary>
     Public Shared Function ModifyView1099MiscTotals() As String
-        Dim hsql As New StringBuilder
-        hsql.Append("BEGIN TRANSACTION;
+        Return "BEGIN TRANSACTION;
 			DROP VIEW IrsForm1099miscTotals;
             CREATE VIEW IrsForm1099miscTotals AS
             SELECT Filer.Id, FilerEntity.EntityName1 AS P_NAME, Misc.IsFinished AS FINISHED, FilerEntity.EntityName2 AS P_NAME2, 
@@ -445,9 +427,7 @@ Partial Public Class QueryBuilder
                          IrsFormData1099Misc AS Misc ON Recipient.Id = Misc.RecipientId
             GROUP BY FilerEntity.EntityName1, FilerEntity.EntityName2, FilerEntity.CompOfficeCode, FilerEntity.TaxId, Misc.IsFinished, Filer.Id
             HAVING Misc.IsFinished = 1;
-            COMMIT;")
-
-        Return hsql.ToString()
+            COMMIT;"
 
     End Function
 
@@ -459,7 +439,7 @@ Partial Public Class QueryBuilder
     Public Shared Function Get1099NecDataForAll(ByRef filingMethod As String) As String
 
         Dim filter = String.Empty
-        Dim hsql = "SELECT f.Id As Id, COUNT(1) AS totalForms,
+        Dim sql = "SELECT f.Id As Id, COUNT(1) AS totalForms,
                                                 SUM(IfNull(frm.AmtFederalIncomeTaxWithheld, 0)) AS FederalIncomeTaxWithheld,
                                                 SUM(IfNull(frm.AmtNonECompensation, 0)) + 
                                                 SUM(IfNull(frm.AmtExcessGoldParachutePmt, 0)) AS TotalAmount,
@@ -473,7 +453,7 @@ Partial Public Class QueryBuilder
         ElseIf filingMethod = "1" Then
             filter = " and frm.IsEFile = 0 "
         End If
-        Return If(String.IsNullOrWhiteSpace(filter), hsql, hsql & filter)
+        Return If(String.IsNullOrWhiteSpace(filter), sql, sql & filter)
 
     End Function
 
@@ -482,8 +462,7 @@ Partial Public Class QueryBuilder
     ''' view does not already exist.
     ''' </summary>
     Public Shared Function ModifyView1099NecTotals() As String
-        Dim hsql As New StringBuilder
-        hsql.Append("BEGIN TRANSACTION;
+        Return "BEGIN TRANSACTION;
 			DROP VIEW IrsForm1099NecTotals;
                 CREATE VIEW IrsForm1099NecTotals AS
                 SELECT Filer.Id, FilerEntity.EntityName1 AS P_NAME, Nec.IsFinished AS FINISHED, FilerEntity.EntityName2 AS P_NAME2, 
@@ -502,9 +481,7 @@ Partial Public Class QueryBuilder
                          IrsFormData1099Nec AS Nec ON Recipient.Id = Nec.RecipientId
                 GROUP BY FilerEntity.EntityName1, FilerEntity.EntityName2, FilerEntity.CompOfficeCode, FilerEntity.TaxId, Nec.IsFinished, Filer.Id
                 HAVING Nec.IsFinished = 1;
-                COMMIT;")
-
-        Return hsql.ToString()
+                COMMIT;"
 
     End Function
 

@@ -1,7 +1,5 @@
 Partial Public Class QueryBuilder
 
-#Region " Declarations "
-#End Region
 #Region "1099misc related"
     ''' <summary>
     ''' Returns the script that drops and recreates the 1099-MISC view. Nothing here runs it;

@@ -1,8 +1,3 @@
-Imports Microsoft.VisualBasic.ApplicationServices
-Imports Microsoft.VisualBasic.FileIO
-Imports System.Data.Common
-Imports System.Text.RegularExpressions
-
 Partial Public Class QueryBuilder
 
   'This DecimalString constant is used by the CASE statements in several methods to remove trailing zeros from the strings

@@ -5,11 +5,9 @@ Partial Public Class QueryBuilder
     ''' this must run only against the older layout.
     ''' </summary>
     Public Shared Function AddQaColumn() As String
-        Dim _strQuery As String = ""
-        _strQuery = "BEGIN TRANSACTION;
+        Return "BEGIN TRANSACTION;
                 ALTER TABLE SoftwareProductKey ADD COLUMN IsAvailableQA NCHAR(3) DEFAULT 'No';
                 COMMIT;"
-        Return _strQuery
     End Function
     ''' <summary>
     ''' Builds a script that replaces the whole key list rather than merging into it. Rows are
@@ -18,9 +16,8 @@ Partial Public Class QueryBuilder
     ''' AddQaColumn must have run first.
     ''' </summary>
     Public Shared Function InsertNewProductKeys() As String
-        Dim _strQuery As String = ""
         ' The delete and all inserts sit in one transaction so they commit together.
-        _strQuery = "BEGIN TRANSACTION;
+        Return "BEGIN TRANSACTION;
                DELETE FROM SoftwareProductKey;
                DELETE from sqlite_sequence where name='SoftwareProductKey';
                INSERT Into SoftwareProductKey (Id, CodeNumber, PartnerName, PartnerSite, SoftwareTitle, IsAvailableQA) values (1, 'XXXX XX01 DM25', 'Retail Partner A', 'main.filing.example', 'LSL', 'Yes');
@@ -37,7 +34,6 @@ Partial Public Class QueryBuilder
                INSERT Into SoftwareProductKey (Id, CodeNumber, PartnerName, PartnerSite, SoftwareTitle, IsAvailableQA) values (12, 'XXXX XX12 AC25', 'Direct Store', 'main.filing.example', 'ACA', 'Yes');
                INSERT Into SoftwareProductKey (Id, CodeNumber, PartnerName, PartnerSite, SoftwareTitle, IsAvailableQA) values (13, 'XXXX XX13 TEST', 'Testsite ACA', 'testsite.filing.example', 'ACA', 'Yes');
                COMMIT;"
-        Return _strQuery
     End Function
     ''' <summary>
     ''' Reading a column that does not exist makes SQLite reject the statement with a no-such-column
@@ -45,14 +41,11 @@ Partial Public Class QueryBuilder
     ''' TitleVersion from one without it.
     ''' </summary>
     Public Shared Function IsExistedVersion() As String
-        Dim _strQuery As String = ""
-        _strQuery = "Select TitleVersion from Setting;"
-        Return _strQuery
+        Return "Select TitleVersion from Setting;"
     End Function
     Public Shared Function CreateTitleVersionInSetting() As String
-        Dim _strQuery As String = ""
         ' Id is copied explicitly, so existing rows keep their Id values across the rebuild.
-        _strQuery = "BEGIN TRANSACTION;
+        Return "BEGIN TRANSACTION;
 			PRAGMA foreign_keys = 0;
 			CREATE TABLE sqlitestudio_temp_table AS SELECT * FROM Setting;
 			DROP TABLE Setting;
@@ -69,20 +62,16 @@ Partial Public Class QueryBuilder
 			DROP TABLE sqlitestudio_temp_table;
 			PRAGMA foreign_keys = 1;
 			COMMIT;"
-        Return _strQuery
     End Function
     ''' <summary>
     ''' Builds the same statement as IsExistedVersion. Here the returned value is what is wanted,
     ''' not the error.
     ''' </summary>
     Public Shared Function GetTitleVersion() As String
-        Dim _strQuery As String = ""
-        _strQuery = "Select TitleVersion from Setting;"
-        Return _strQuery
+        Return "Select TitleVersion from Setting;"
     End Function
     Public Shared Function RemoveDelawareDirectStateFiling() As String
-        Dim _strQuery As String
-        Return _strQuery
+        Return Nothing
     End Function
     ''' <summary>
     ''' Builds an insert for one preparer row with PreparerEntityId 1. ProductKey, ProductName,
@@ -91,27 +80,22 @@ Partial Public Class QueryBuilder
     ''' not given and is assigned on insert. Columns not listed, such as InstallGuid, are left NULL.
     ''' </summary>
     Public Shared Function CreatePeparerRecord(title As String) As String
-        Dim _strQuery As String = ""
         ' Apostrophes in title are doubled so the value stays one SQL literal. For example, Jo's
         ' becomes 'Jo''s'.
-        _strQuery = "INSERT INTO Preparer (PreparerEntityId, ProductKey, SoftwareTitle, ProductName, PreparerEmail, 
+        Return "INSERT INTO Preparer (PreparerEntityId, ProductKey, SoftwareTitle, ProductName, PreparerEmail, 
                 UserId, PartnerWebsite, IsAccountCreated, hasTutorials, IsEfileGuide, IsTestPrint, showEFileMessage,
                 isCorrectMessage, IsEfilePromoted, IsRegistered)
                 VALUES (1, '', '" + Replace(title, "'", "''") + "', '', '', '', '', False, True, True, True, True, True, True, False)"
-        Return _strQuery
     End Function
     Public Shared Function UpdateEfile4Biz() As String
-        Dim _strQuery As String
-        Return _strQuery
+        Return Nothing
     End Function
     ''' <summary>
     ''' Like IsExistedVersion, this statement errors on a Preparer table that predates
     ''' OptionToEfile, and that error tells the two layouts apart.
     ''' </summary>
     Public Shared Function IsExistedOptionToEfile() As String
-        Dim _strQuery As String = ""
-        _strQuery = "Select OptionToEfile from Preparer;"
-        Return _strQuery
+        Return "Select OptionToEfile from Preparer;"
     End Function
     ''' <summary>
     ''' Builds a script that rebuilds Preparer to add OptionToEfile, and every existing row gets
@@ -121,9 +105,8 @@ Partial Public Class QueryBuilder
     ''' because the new layout declares it NOT NULL.
     ''' </summary>
     Public Shared Function CreateOptionToEfilePreparer() As String
-        Dim _strQuery As String = ""
         ' Id is copied rather than reassigned, so existing preparer rows keep their numbers.
-        _strQuery = "BEGIN TRANSACTION;
+        Return "BEGIN TRANSACTION;
 				DROP TABLE IF EXISTS sqlitestudio_temp_table;
                 PRAGMA foreign_keys = 0;
                 CREATE TABLE sqlitestudio_temp_table AS SELECT * FROM Preparer;
@@ -175,20 +158,15 @@ Partial Public Class QueryBuilder
             DROP TABLE IF EXISTS sqlitestudio_temp_table;
             PRAGMA foreign_keys = 1;
 			COMMIT;"
-        Return _strQuery
     End Function
     ''' <summary>
     ''' Reads the preparer row(s); EfileMsg reads IsUsed of the first.
     ''' </summary>
     Public Shared Function GetPreparer() As String
-        Dim _strQuery As String = ""
-        _strQuery = "Select * from Preparer;"
-        Return _strQuery
+        Return "Select * from Preparer;"
     End Function
     Public Shared Function CheckDeadlineTable() As String
-        Dim _strQuery As String = ""
-        _strQuery = "Select * from FilingDeadlines;"
-        Return _strQuery
+        Return "Select * from FilingDeadlines;"
     End Function
     ''' <summary>
     ''' Builds a script that clears FilingDeadlines and reloads 23 rows in one transaction. No Id is
@@ -197,8 +175,7 @@ Partial Public Class QueryBuilder
     ''' them as labels rather than parseable dates, because several values also begin with a space.
     ''' </summary>
     Public Shared Function FillUpDeadLines() As String
-        Dim _strQuery As String = ""
-        _strQuery = "BEGIN TRANSACTION;
+        Return "BEGIN TRANSACTION;
                DELETE FROM FilingDeadlines;
                DELETE from sqlite_sequence where name='FilingDeadlines';
 			   INSERT into FilingDeadlines (FormType, RecipientCopy, PaperFiling, ElectronicFiling, SoftwareVersion) values ('1094-B', 'N/A', 'March 2', 'March 31', '13');
@@ -225,16 +202,13 @@ Partial Public Class QueryBuilder
                INSERT into FilingDeadlines (FormType, RecipientCopy, PaperFiling, ElectronicFiling, SoftwareVersion) values ('W-2', 'January 31', ' February 2', ' February 2', '12');
                INSERT into FilingDeadlines (FormType, RecipientCopy, PaperFiling, ElectronicFiling, SoftwareVersion) values ('W-3', 'N/A', ' February 2', ' February 2', '12');
 			   COMMIT;"
-        Return _strQuery
     End Function
     ''' <summary>
     ''' Reads every row of TopDomainList. On a database without that table, SQLite rejects the
     ''' statement instead of returning an empty result.
     ''' </summary>
     Public Shared Function ChecktopDomainTable() As String
-        Dim _strQuery As String = ""
-        _strQuery = "Select * from TopDomainList;"
-        Return _strQuery
+        Return "Select * from TopDomainList;"
     End Function
     ''' <summary>
     ''' Builds a script that drops TopDomainList outright and recreates it empty, so any rows it
@@ -242,8 +216,7 @@ Partial Public Class QueryBuilder
     ''' values longer than 25 characters are stored as given.
     ''' </summary>
     Public Shared Function CreateTopDomainListTable() As String
-        Dim _strQuery As String = ""
-        _strQuery = "BEGIN TRANSACTION;
+        Return "BEGIN TRANSACTION;
 				DROP TABLE IF EXISTS sqlitestudio_temp_table;
                 PRAGMA foreign_keys = 0;
                 DROP TABLE IF EXISTS TopDomainList;
@@ -252,6 +225,5 @@ Partial Public Class QueryBuilder
 					Domain    VARCHAR (25),
 					Other     VARCHAR (20));
 				COMMIT;"
-        Return _strQuery
     End Function
 End Class
