@@ -58,8 +58,7 @@ Partial Public Class QueryBuilder
 
         ' The fragment extends WHERE f.Id = @FilerId, so it only works while nothing follows that
         ' clause in the base text.
-        sql = sql & addedToSql
-        Return sql
+        Return sql & addedToSql
     End Function
 
     ''' <summary>
@@ -167,8 +166,7 @@ Partial Public Class QueryBuilder
             addedToSql = " and frm.IsEFile = 0 "
         End If
 
-        sql = sql & addedToSql
-        Return sql
+        Return sql & addedToSql
     End Function
 
     ''' <summary>
@@ -231,8 +229,7 @@ Partial Public Class QueryBuilder
             addedToSql = " and frm.IsEFile = 0 "
         End If
 
-        sql = sql & addedToSql
-        Return sql
+        Return sql & addedToSql
     End Function
 
     ''' <summary>
@@ -289,8 +286,7 @@ Partial Public Class QueryBuilder
             addedToSql = " and frm.IsEFile = 0 "
         End If
 
-        sql = sql & addedToSql
-        Return sql
+        Return sql & addedToSql
     End Function
 
     ''' <summary>
@@ -344,8 +340,7 @@ Partial Public Class QueryBuilder
             addedToSql = " and frm.IsEFile = 0 "
         End If
 
-        sql = sql & addedToSql
-        Return sql
+        Return sql & addedToSql
     End Function
 
     ''' <summary>
