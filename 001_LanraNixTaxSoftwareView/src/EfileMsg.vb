@@ -32,15 +32,14 @@ Public Class EfileMsg
         End If
         ' This dialog hides, and every open document closes, before any sign-in window opens.
         Me.Hide()
-        For Each Each_Form As Form In MdiHost.MdiChildren
-            Each_Form.Close()
+        For Each child As Form In MdiHost.MdiChildren
+            child.Close()
         Next
 
         CurrMdiHostVm.GetData()
-        Dim DataConnString As String = Base.DataConnString
         ' Only the first row's IsUsed, read as the text "True", leads to sign-in; any other value
         ' opens account creation, and an empty result throws.
-        If DbUtils.ExecuteSqLiteDataset(DataConnString, QueryBuilder.GetPreparer).Tables(0).Rows(0)("IsUsed").ToString = "True" Then
+        If DbUtils.ExecuteSqLiteDataset(Base.DataConnString, QueryBuilder.GetPreparer).Tables(0).Rows(0)("IsUsed").ToString = "True" Then
             ' When the season is ending, this dialog owns sign-in instead of the host.
             If CurrMdiHostVm.IsEfileSeasonEnding() Then
                 CurrMdiHostVm.EfileSeasonDuration()
@@ -51,11 +50,11 @@ Public Class EfileMsg
                 Login.ShowDialog()
             End If
         Else
-            Dim CreatAcount As New CreateAcount(CurrMdiHostVm) With
+            Dim CreateAccount As New CreateAcount(CurrMdiHostVm) With
             {
             .GetLoginin = "getLoginin",
             .StartPosition = FormStartPosition.CenterParent}
-            CreatAcount.ShowDialog()
+            CreateAccount.ShowDialog()
         End If
         Me.Close()
     End Sub

@@ -1,4 +1,3 @@
-Imports System.ComponentModel
 Imports LanraNix.TaxSoftware.Enums
 Imports LanraNix.TaxSoftware.ViewModel
 Imports LanraNix.Utilities
@@ -89,10 +88,8 @@ Partial Public Class IrsFormw3Uc
         If errs.Count > 0 Then
             Return errs
         Else
-            If errs.Count = 0 Then
-                Vm.UpdateTaxData()
-                BChange = False
-            End If
+            Vm.UpdateTaxData()
+            BChange = False
             Return errs
         End If
     End Function
@@ -155,7 +152,6 @@ Partial Public Class IrsFormw3Uc
         Vm.NonqualifiedPlans = txtNonqualifiedPlans.Text
         Vm.DeferredCompensation = txtDeferredCompensation.Text
         Vm.IncomeBySickPay = txtIncomeBySickPay.Text
-        Vm.StateCode = cbbState.SelectedText
         Vm.StateWages = txtStateWages.Text
         Vm.StateIncome = txtStateIncome.Text
         Vm.LocalWages = txtLocalWages.Text
@@ -175,9 +171,7 @@ Partial Public Class IrsFormw3Uc
         txtControlNumber.Text = String.Empty
         ResetKindOfPayer()
         ResetKindOfEmployers()
-        ' False converts to Unchecked (0).
-        cbIsThirdPartySickPay.CheckState = False
-        txtControlNumber.Text = String.Empty
+        cbIsThirdPartySickPay.CheckState = CheckState.Unchecked
         txtWages.Text = String.Empty
         txtFedIncomeTWH.Text = String.Empty
         txtSSWages.Text = String.Empty
@@ -210,14 +204,14 @@ Partial Public Class IrsFormw3Uc
             ' Nothing clears the whole group. Otherwise boxes whose Text equals the given box's
             ' Text keep their state.
             If checkedCb Is Nothing OrElse cb.Text <> checkedCb.Text Then
-                cb.CheckState = False
+                cb.CheckState = CheckState.Unchecked
             End If
         Next
     End Sub
     Public Sub ResetKindOfEmployers(Optional checkedCb As CheckBox = Nothing)
         For Each cb As CheckBox In _kindOfEmployers
             If checkedCb Is Nothing OrElse cb.Text <> checkedCb.Text Then
-                cb.CheckState = False
+                cb.CheckState = CheckState.Unchecked
             End If
         Next
     End Sub
@@ -231,8 +225,7 @@ Partial Public Class IrsFormw3Uc
             Exit Sub
         End If
 
-        Dim cb As New CheckBox
-        cb = sender
+        Dim cb As CheckBox = sender
         ' Unchecks every other payer box, matched by caption Text, then forces this one checked.
         ' Clicking a checked box leaves it checked, so the group acts like radio buttons.
         ResetKindOfPayer(cb)
@@ -246,8 +239,7 @@ Partial Public Class IrsFormw3Uc
             Exit Sub
         End If
 
-        Dim cb As New CheckBox
-        cb = sender
+        Dim cb As CheckBox = sender
         ' Same single-choice rule as the payer group, for employer kinds.
         ResetKindOfEmployers(cb)
         cb.CheckState = CheckState.Checked
@@ -298,10 +290,10 @@ Partial Public Class IrsFormw3Uc
         End If
     End Sub
     Private Sub txtPhone_TextChanged(sender As Object, e As EventArgs) Handles FaxNumTextBox.TextChanged, txtPhoneNum.TextChanged
-        ' Skips formatting while Backspace (key code 8) is the last key, so deleting past a
+        ' Skips formatting while Backspace is the last key, so deleting past a
         ' separator does not add it back. Typing builds "(555) 123-": one digit becomes "(5",
         ' length 4 appends ") ", length 9 appends "-".
-        If Not (_changeCode = 8 Or String.IsNullOrEmpty(sender.text)) Then
+        If Not (_changeCode = Keys.Back Or String.IsNullOrEmpty(sender.text)) Then
             If sender.text.Length = 1 And sender.text.StartsWith("(") = False Then
                 ' Setting Text raises TextChanged again. The new length no longer matches the
                 ' check, so it does not loop. The caret is moved to the end because replacing Text
@@ -327,14 +319,14 @@ Partial Public Class IrsFormw3Uc
     End Sub
 
     Private Sub ReadOnly_Click(sender As Object, e As EventArgs)
-        Dim PD As DataList = TryCast(ParentForm, DataList)
+        Dim dialog As DataList = TryCast(ParentForm, DataList)
         Dim strFirstPart As String = "The 'Paper' filing method must be selected"
         Dim strSecondPart As String = " in order to edit this field."
         Dim strThirdPart As String = " and Third-party Sick pay must be checked"
 
         ' The filing method is read again on every click. Any non-paper choice locks all eight
         ' boxes and clears BChange.
-        If Not PD.cbGetEfile.Text.Contains("Paper") Then
+        If Not dialog.cbGetEfile.Text.Contains("Paper") Then
             ' The control Name picks the longer message for the sick-pay amount box.
             If sender.name = "txtIncomeBySickPay" Then
                 MsgBox(strFirstPart & strThirdPart & strSecondPart, vbExclamation, "W-3")

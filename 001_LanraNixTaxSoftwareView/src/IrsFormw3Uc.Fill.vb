@@ -12,7 +12,7 @@ Partial Public Class IrsFormw3Uc
     ''' created and every box keeps its current text. filerId is used only as the filer Id.
     ''' </summary>
     Private Sub FillData(ByVal filerId As String)
-        If Vm.CurrRecipientVm Is Nothing OrElse Vm.CurrRecipientVm Is Nothing Then
+        If Vm.CurrRecipientVm Is Nothing Then
             Vm.CurrRecipientVm = New RecipientVm
         End If
         If DtFiler.Rows.Count > 0 Then
@@ -24,7 +24,7 @@ Partial Public Class IrsFormw3Uc
             Vm.CurrRecipientVm.ParentFilerVm.Id = filerId
             ' TaxId is stored encrypted. It is decrypted once here, and the plain value goes to
             ' both the view model and the EIN box.
-            Vm.CurrRecipientVm.ParentFilerVm.TaxId = CStr(DataEncryption.Decrypt(DtFiler.Rows(0)("TaxId").ToString))
+            Vm.CurrRecipientVm.ParentFilerVm.TaxId = DataEncryption.Decrypt(DtFiler.Rows(0)("TaxId").ToString)
 
             Vm.CurrRecipientVm.ParentFilerVm.EntityName1 = DtFiler.Rows(0)("EntityName1").ToString
             Vm.CurrRecipientVm.ParentFilerVm.EntityName2 = DtFiler.Rows(0)("EntityName2").ToString
@@ -272,23 +272,23 @@ Partial Public Class IrsFormw3Uc
         BChange = True
     End Sub
     Private Sub Numeric_KeyPress(sender As Object, e As KeyPressEventArgs)
-        ' Chr(8) is backspace, so editing still works. Char.IsNumber also accepts non-ASCII
+        ' Backspace gets through, so editing still works. Char.IsNumber also accepts non-ASCII
         ' numeric characters.
-        If Not Char.IsNumber(e.KeyChar) AndAlso Not e.KeyChar = Chr(8) Then
+        If Not Char.IsNumber(e.KeyChar) AndAlso Not e.KeyChar = ChrW(Keys.Back) Then
             e.Handled = True
         End If
     End Sub
 
     Private Sub TaxId_KeyPress(sender As Object, e As KeyPressEventArgs)
         ' Numbers and hyphen chracter are allowed.
-        If Not Char.IsNumber(e.KeyChar) AndAlso Not e.KeyChar = Chr(8) AndAlso Not e.KeyChar = Chr(45) Then
+        If Not Char.IsNumber(e.KeyChar) AndAlso Not e.KeyChar = ChrW(Keys.Back) AndAlso Not e.KeyChar = "-"c Then
             e.Handled = True
         End If
     End Sub
 
     Private Sub AmtBox_KeyPress(sender As Object, e As KeyPressEventArgs)
         ' Numbers and dot characters are allowed.
-        If Not Char.IsNumber(e.KeyChar) AndAlso Not e.KeyChar = Chr(8) AndAlso Not e.KeyChar = Chr(46) Then
+        If Not Char.IsNumber(e.KeyChar) AndAlso Not e.KeyChar = ChrW(Keys.Back) AndAlso Not e.KeyChar = "."c Then
             e.Handled = True
         End If
     End Sub
@@ -314,7 +314,5 @@ Partial Public Class IrsFormw3Uc
         txtFilerAddressLine2.Text = String.Empty
         txtFilerAddressCityStateZip.Text = String.Empty
         txtFilerPhone.Text = String.Empty
-        txtFilerAddressLine1.Text = String.Empty
-        txtFilerAddressLine2.Text = String.Empty
     End Sub
 End Class

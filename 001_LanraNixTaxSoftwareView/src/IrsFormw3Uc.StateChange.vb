@@ -1,6 +1,3 @@
-Imports System.Drawing.Printing
-Imports LanraNix.TaxSoftware.Enums
-
 Partial Public Class IrsFormw3Uc
     Inherits System.Windows.Forms.UserControl
 
