@@ -5,7 +5,6 @@ using FireFormInterfaces.Forms2025;
 using System;
 using System.Collections.Generic;
 using System.Linq;
-using System.Data;
 using System.IO;
 using System.Reflection;
 
@@ -22,11 +21,10 @@ namespace FireFormPDF.Forms2025 // DO NOT CHANGE NAMESPACE
         public List<I_1095_B> ExtractOperableItems(List<object> objects)
         {
             //Forms that are compatible with this PDF
-            Type ForF1040ES = typeof(I_1095_B);
+            Type formType = typeof(I_1095_B);
 
-            var Forf1040ES = objects.Where(q => ForF1040ES.IsAssignableFrom(q.GetType()))
+            return objects.Where(q => formType.IsAssignableFrom(q.GetType()))
                                          .Select(q => (I_1095_B)q).ToList();
-            return Forf1040ES;
         }
 
         /// <summary>
@@ -51,11 +49,7 @@ namespace FireFormPDF.Forms2025 // DO NOT CHANGE NAMESPACE
             List<List<FieldData>> data = new List<List<FieldData>>();
             foreach (I_1095_B form in operableItems)
             {
-                var frm = form as _1095_B;
-
-                var dt = frm.ToFieldData();
-
-                data.Add(dt);
+                data.Add((form as _1095_B).ToFieldData());
             }
             
             //Generate a list of FieldData that shows the contents assigned. (depending on the number of forms per page)
@@ -63,8 +57,7 @@ namespace FireFormPDF.Forms2025 // DO NOT CHANGE NAMESPACE
 
             //Set the info of the PDF
             var assembly = Assembly.GetExecutingAssembly();
-            var resourceName = RESOURCE_NAME;
-            Stream templateStream = assembly.GetManifestResourceStream(resourceName);
+            Stream templateStream = assembly.GetManifestResourceStream(RESOURCE_NAME);
             Generate generator = new Generate(templateStream, parameters.IsDraft, parameters.PrintType == PrintParameters.PrintTypeEnum.Preview);
             
             //foreach page add the data
@@ -104,11 +97,7 @@ namespace FireFormPDF.Forms2025 // DO NOT CHANGE NAMESPACE
             List<List<FieldData>> data = new List<List<FieldData>>();
             foreach (I_1095_B form in operableItems)
             {
-                var frm = form as _1095_B;
-
-                var dt = frm.ToFieldData();
-
-                data.Add(dt);
+                data.Add((form as _1095_B).ToFieldData());
             }
             
             //Generate a list of FieldData that show the contents assigned. (depending on the number of forms per page)
@@ -116,8 +105,7 @@ namespace FireFormPDF.Forms2025 // DO NOT CHANGE NAMESPACE
 
             //Set the info of the PDF
             var assembly = Assembly.GetExecutingAssembly();
-            var resourceName = RESOURCE_NAME;
-            Stream templateStream = assembly.GetManifestResourceStream(resourceName);
+            Stream templateStream = assembly.GetManifestResourceStream(RESOURCE_NAME);
             Generate generator = new Generate(templateStream, parameters.IsDraft, parameters.PrintType == PrintParameters.PrintTypeEnum.Preview);
             
             //foreach page add the data
@@ -133,7 +121,7 @@ namespace FireFormPDF.Forms2025 // DO NOT CHANGE NAMESPACE
         }
 
         /// <summary>
-        /// This function recieves a list of list of form data and transform it to a list of lists according to the number of forms per page passed
+        /// This function receives a list of list of form data and transform it to a list of lists according to the number of forms per page passed
         /// </summary>
         /// <param name="data">List of list of form data</param>
         /// <param name="numberOfFormsPerPage">Number of forms per page that will be used</param>
@@ -146,7 +134,7 @@ namespace FireFormPDF.Forms2025 // DO NOT CHANGE NAMESPACE
             //Fill data for all the forms on each page.
             if (sameRecipientPerPage)
             {
-                //Assing the same form to all the forms in the page
+                //Assign the same form to all the forms in the page
                 foreach (List<FieldData> lst in data)
                 {
                     List<FieldData> lstForm = new List<FieldData>();
@@ -171,7 +159,7 @@ namespace FireFormPDF.Forms2025 // DO NOT CHANGE NAMESPACE
             }
             else
             {
-                //Assing the different forms to all the forms in the page
+                //Assign the different forms to all the forms in the page
                 int formNo = 1;
                 List<FieldData> lstForm = new List<FieldData>();
                 foreach (List<FieldData> lst in data)
