@@ -69,7 +69,7 @@ namespace RalriTo.Forms2025
                 fields.Add(Box(line + "b", At(CoveredTin, row)));
                 fields.Add(Box(line + "c", Date(At(CoveredDateOfBirth, row))));
                 fields.Add(Box(line + "d", Check(At(CoveredAll12Months, row))));
-                for (int month = 0; month < 12; month++)
+                for (int month = 0; month < Months.Length; month++)
                     fields.Add(Box(line + Months[month], Check(At(At(CoveredMonths, row), month))));
             }
             return fields;

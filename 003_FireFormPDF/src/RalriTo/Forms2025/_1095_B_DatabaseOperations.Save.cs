@@ -67,7 +67,7 @@ namespace RalriTo.Forms2025
                     values.Add(_1095_B.At(item.CoveredTin, row));
                     values.Add(_1095_B.At(item.CoveredDateOfBirth, row));
                     values.Add(_1095_B.At(item.CoveredAll12Months, row));
-                    for (int month = 0; month < 12; month++) values.Add(_1095_B.At(_1095_B.At(item.CoveredMonths, row), month));
+                    for (int month = 0; month < _1095_B.Months.Length; month++) values.Add(_1095_B.At(_1095_B.At(item.CoveredMonths, row), month));
                 }
                 table.Rows.Add(values.Select(v => v ?? DBNull.Value).ToArray());
             }
