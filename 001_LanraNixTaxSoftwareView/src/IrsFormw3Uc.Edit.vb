@@ -293,7 +293,7 @@ Partial Public Class IrsFormw3Uc
         ' Skips formatting while Backspace is the last key, so deleting past a
         ' separator does not add it back. Typing builds "(555) 123-": one digit becomes "(5",
         ' length 4 appends ") ", length 9 appends "-".
-        If Not (_changeCode = Keys.Back Or String.IsNullOrEmpty(sender.text)) Then
+        If Not (_lastKeyCode = Keys.Back Or String.IsNullOrEmpty(sender.text)) Then
             If sender.text.Length = 1 And sender.text.StartsWith("(") = False Then
                 ' Setting Text raises TextChanged again. The new length no longer matches the
                 ' check, so it does not loop. The caret is moved to the end because replacing Text
@@ -313,9 +313,9 @@ Partial Public Class IrsFormw3Uc
     End Sub
 
     Private Sub txtPhone_KeyDown(sender As Object, e As KeyEventArgs) Handles FaxNumTextBox.KeyDown, txtPhoneNum.KeyDown
-        ' KeyDown fires before TextChanged, so _changeCode holds the key behind the current text
+        ' KeyDown fires before TextChanged, so _lastKeyCode holds the key behind the current text
         ' change.
-        _changeCode = e.KeyCode
+        _lastKeyCode = e.KeyCode
     End Sub
 
     Private Sub ReadOnly_Click(sender As Object, e As EventArgs)

@@ -107,7 +107,7 @@ Partial Public Class IrsFormw3Uc
 
     End Sub
 
-    Private Sub IrsFormw3UC_Load(sender As Object, e As EventArgs) Handles MyBase.Load
+    Private Sub IrsFormw3Uc_Load(sender As Object, e As EventArgs) Handles MyBase.Load
         Style.ChangeFormColors(Me)
         Style.ChangeControlColors(Me)
 

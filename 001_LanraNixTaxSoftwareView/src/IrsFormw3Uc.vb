@@ -43,7 +43,7 @@ Partial Public Class IrsFormw3Uc
 
     Private _currentRecipientVm As RecipientVm
     Private _selectedKindOfPayer As String
-    Private _changeCode As Integer
+    Private _lastKeyCode As Integer
     Public BChange As Boolean = False
 
 
