@@ -12,14 +12,13 @@ Public Class ProgramStartTests
         Assert.Equal("LSL", host.Text)
         Assert.True(host.IsMdiContainer)
         Dim lists As New List(Of String)
-        Dim look As New Timer With {.Interval = 50}
-        AddHandler look.Tick, Sub() lists.AddRange(Application.OpenForms.OfType(Of EfileMsg).
-            SelectMany(Function(d) {d.pnlEfileTR, d.pnlEfileLSL, d.pnlACA}).Where(Function(p) p.Visible).Select(Function(p) p.Name))
-        look.Start()
-        Dim opened = Answered(Sub() host.mnuEfile.PerformClick())
-        look.Stop()
+        Dim opened = Answered(Sub() host.mnuEfile.PerformClick(),
+                              seeing:=Sub(f)
+                                          Dim d = DirectCast(f, EfileMsg)
+                                          lists.AddRange({d.pnlEfileTR, d.pnlEfileLSL, d.pnlACA}.Where(Function(p) p.Visible).Select(Function(p) p.Name))
+                                      End Sub)
         Assert.Equal("E-File Here!: ", opened.Single().Substring(0, 14))
-        Assert.Equal({"pnlEfileLSL"}, lists.Distinct())
+        Assert.Equal({"pnlEfileLSL"}, lists)
 
         host.mnuQuickHelp.PerformClick()
         Dim help = Application.OpenForms.OfType(Of QuickHelpUserControl).Single()

@@ -25,9 +25,10 @@ Public Module Screens
 
     ''' <summary>
     ''' Runs the action; each modal window it opens (a message box included) is read and closed.
-    ''' Returns each as "caption: text".
+    ''' Returns each as "caption: text"; seeing, if given, looks at each one while it is still shown.
     ''' </summary>
-    Public Function Answered(action As Action, Optional known As IEnumerable(Of Form) = Nothing) As List(Of String)
+    Public Function Answered(action As Action, Optional known As IEnumerable(Of Form) = Nothing,
+                             Optional seeing As Action(Of Form) = Nothing) As List(Of String)
         Dim seen As New List(Of String)
         Dim before = Application.OpenForms.Cast(Of Form).Concat(If(known, {})).ToList()
         Dim timer As New Timer With {.Interval = 150}
@@ -35,6 +36,7 @@ Public Module Screens
             Sub()
                 For Each f In Application.OpenForms.Cast(Of Form).Where(Function(o) Not before.Contains(o) AndAlso o.Visible).ToList()
                     seen.Add(f.Text & ": " & DialogText(f))
+                    seeing?.Invoke(f)
                     f.Close()
                 Next
             End Sub
